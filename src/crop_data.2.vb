@@ -9,7 +9,7 @@ Partial Public Class crop_data
     Dim climate(900) As String
     Dim obs(900) As String
     Dim type_response(900) As String
-    Dim vs(900) As String
+    Public vs(900) As String
     Dim latin_name(900) As String
     Dim name_crop_c(20) As String
     Dim name_station(4500) As String
@@ -40,12 +40,12 @@ Partial Public Class crop_data
     Dim dur_c(900) As Single
     Dim dur_d(900) As Single
     Dim tb(900) As Single
-    Dim kcm(20) As Single
-    Dim kce(20) As Single
+    Public kcm(20) As Single
+    Public kce(20) As Single
     Dim cwr(20) As Single
     Dim price_harvest(20) As Single
     Dim soil_textures() As String = New String(6) {}
-    Dim ihd() As Single = {0, 60, 100, 150, 160, 130, 190}
+    Public ihd() As Single = {0, 60, 100, 150, 160, 130, 190}
     Dim irrigation_method() As String = New String(4) {}
     Dim ue() As Single = {0, 4, 5, 6, 7, 8, 12}
     ''' <summary>
@@ -73,8 +73,8 @@ Partial Public Class crop_data
     Dim k_yield(20) As Single
     Dim N_fix_code(200) As Integer
     Dim n_fix_c(20) As Integer
-    Dim HYDRO_GROUP() As Single = {0, 1, 2, 2, 2, 3, 4}
-    Dim CN2(300, 4) As Single
+    Public HYDRO_GROUP() As Single = {0, 1, 2, 2, 2, 3, 4}
+    Public CN2(300, 4) As Single
     Dim sd_temp(5000, 12) As Single
     Dim x(85000, 12, 7) As Single
     Dim longitude(4500) As Single
@@ -84,21 +84,21 @@ Partial Public Class crop_data
     Dim y_factor_crop(20) As Single
     Dim dm_h(200) As Single
     Dim dm_r(200) As Single
-    Dim tbase(20) As Single
+    Public tbase(20) As Single
     Dim rue_max(900) As Single
-    Dim rue_pot(20) As Single
-    Dim hi_pot(20) As Single
-    Dim dry(20) As Single
-    Dim zr_max(20) As Single
+    Public rue_pot(20) As Single
+    Public hi_pot(20) As Single
+    Public dry(20) As Single
+    Public zr_max(20) As Single
     Dim yb(20) As Single
     Dim k_f(900) As Single
-    Dim k_fp(20) As Single
-    Dim start_doy(20) As Integer
+    Public k_fp(20) As Single
+    Public start_doy(20) As Integer
     Dim t_a(20) As Integer
     Dim t_b(20) As Integer
     Dim t_c(20) As Integer
     Dim t_d(20) As Integer
-    Dim zt(4, 20) As Integer
+    Public zt(4, 20) As Integer
     Dim lr_cor(20) As Single
     Dim ec_soil_cor(20) As Single
     Dim yield_cor(20) As Single

@@ -111,9 +111,8 @@ Partial Public Class crop_data
 
 
         Dim m As Integer
-        ' Station count is fixed at 4269. Both station resources must have at least that many
-        ' entries.
-        For j = 1 To 4269
+        ' One station per line of the list after its header; all_files holds a block for each.
+        For j = 1 To lines5.Length - 1
             line5 = lines5(j).Split(",")
             name_station(j) = Trim(line5(0))
             longitude(j) = Val(line5(1))
@@ -144,7 +143,7 @@ Partial Public Class crop_data
 
         ListBox6.Items.Clear()
 
-        For j = 1 To 4269
+        For j = 1 To lines5.Length - 1
             l = l + 1
 
             ' Stations must be sorted so that each country is contiguous. A country that reappears
@@ -152,13 +151,15 @@ Partial Public Class crop_data
             If country_station(j) <> country_station(j - 1) Then
                 m = m + 1
                 name_country(m) = country_station(j)
-                ' A group's station count is stored when the next group starts.
+                ' A group's station count is stored when the next group starts, the last
+                ' group's after the loop.
                 stations_per_country(m - 1) = l - 1
                 l = 1
             End If
 
             name_sta(m, l) = name_station(j)
         Next j
+        stations_per_country(m) = l
 
         For j = 1 To m
             ComboBox2.Items.Add(name_country(j))
