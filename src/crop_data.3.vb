@@ -251,8 +251,8 @@ Partial Public Class crop_data
             End If
 
         Next
-        ' ue is read here by the 0-based list position, unlike the 1-based crop arrays.
-        ue_soil = ue(soil_type_clb.SelectedIndex)
+        ' ue, like ihd, holds the soils from index 1, one past the 0-based list position.
+        ue_soil = ue(soil_type_clb.SelectedIndex + 1)
     End Sub
 
     Private Sub desal_clb_SelectedIndexChanged(sender As Object, e As EventArgs) Handles desal_clb.SelectedIndexChanged

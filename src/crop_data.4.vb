@@ -95,7 +95,7 @@ Partial Public Class crop_data
         motor_clb.SetItemChecked(0, True)
         soil_type_clb.SelectedIndex = 2
         ' Reads ue only after the selected index is set to 2.
-        ue_soil = ue(soil_type_clb.SelectedIndex)
+        ue_soil = ue(soil_type_clb.SelectedIndex + 1)
         desal_clb.SelectedIndex = 0
         motor_clb.SelectedIndex = 0
 
@@ -564,7 +564,7 @@ Partial Public Class crop_data
                     ' This year's maximum yield is scaled by 0.75 and y_factor_crop. cwr is per
                     ' year, while et_season stays the long-term mean.
                     yield_n_adj = 0.75 * analyze_weather.yield_max(i, ic) * y_factor_crop(i)
-                    name_crop_yearn = cycle_dgv.Rows(i - 1).Cells(0).Value.ToString
+                    name_crop_yearn = Crop_info.Rows(i - 1).Cells(0).Value.ToString
 
                     price_harvest(i) = Crop_info.Rows(i - 1).Cells(10).Value.ToString
                     cwr(i) = analyze_weather.cwr_seasonb(i, ic)
