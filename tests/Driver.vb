@@ -1,0 +1,102 @@
+Imports System.Reflection
+Imports Crop_ET
+
+''' <summary>
+''' Drives the program's main window as a user does: each test gets a new main window, in a new
+''' empty working folder, where the program writes its files.
+''' </summary>
+Module Driver
+
+    Function Open(Optional weatherFiles As String() = Nothing) As crop_data
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "cropet-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "weather"))
+        For Each name As String In If(weatherFiles, {})
+            File.WriteAllText(Path.Combine(dir, "weather", name), "")
+        Next
+        Directory.SetCurrentDirectory(dir)
+        Crop_ET.My.MyProject.Forms.crop_data = Nothing
+        Dim f As crop_data = Crop_ET.My.MyProject.Forms.crop_data
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Sub ShowTab(f As crop_data, index As Integer)
+        f.TabControl1.SelectedIndex = index
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A click on the content of a grid cell.</summary>
+    Sub ClickCell(grid As DataGridView, col As Integer, row As Integer)
+        grid.CurrentCell = grid(col, row)
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Invoke(grid, {New DataGridViewCellEventArgs(col, row)})
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action and answers each message box it opens with OK, once ready() holds;
+    ''' returns the texts of the boxes.
+    ''' </summary>
+    Function Answering(action As Action, Optional ready As Func(Of Boolean) = Nothing) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If box.GetType().Name.Contains("MessageBox") AndAlso (ready Is Nothing OrElse ready()) Then
+                        texts.Add(box.Text & vbLf & String.Join(vbLf, From field In box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+                                                                      Where field.FieldType Is GetType(String)
+                                                                      Select CStr(field.GetValue(box))))
+                        box.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>Job 7: generates daily weather for a station and waits for the generator.</summary>
+    Function GenerateWeather(f As crop_data, country As String, station As String, years As Integer) As String
+        ShowTab(f, 1)
+        f.ComboBox2.SelectedItem = country
+        f.ListBox6.SelectedItem = station
+        f.NumericUpDown8.Value = years
+        Dim gen As String = Path.Combine(CurDir(), station & "_gen.csv")
+        Dim lastYear As String = (2000 + years).ToString()
+        Answering(Sub() f.Button18.PerformClick(),
+                  Function()
+                      Try
+                          Dim text As String = File.ReadAllText(gen)
+                          Return text.EndsWith(vbLf) AndAlso text.Substring(text.Length - 60).Contains(lastYear & ",")
+                      Catch ex As IOException
+                          Return False
+                      End Try
+                  End Function)
+        Return station & "_gen.csv"
+    End Function
+
+    ''' <summary>Jobs 2, 3 and 5: picks a crop, adds its base cycle row to the pattern and proceeds.</summary>
+    Sub Pattern(f As crop_data, crop As String, Optional cycleRow As Integer = 0)
+        ShowTab(f, 0)
+        f.ComboBox1.SelectedItem = crop
+        ClickCell(f.cycle_dgv, 10, cycleRow)
+        f.Button2.PerformClick()
+    End Sub
+
+    ''' <summary>Jobs 8 and 10: picks the weather file and calculates ET.</summary>
+    Sub CalculateET(f As crop_data, weatherFile As String)
+        ShowTab(f, 2)
+        f.ListBox7.SelectedItem = weatherFile
+        f.Button20.PerformClick()
+    End Sub
+
+    Function Cell(grid As DataGridView, col As Integer, row As Integer) As Double
+        Return Val(grid(col, row).Value)
+    End Function
+
+End Module
