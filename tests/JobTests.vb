@@ -127,12 +127,17 @@ Public Class JobTests
         Assert.Equal(3, f.TabControl1.SelectedIndex)
     End Sub
 
-    <Fact>
-    Sub IrrigationMethod_SetsPresets()
+    <Theory>
+    <InlineData(0, 90, 0, 5)>
+    <InlineData(1, 85, 5, 65)>
+    <InlineData(2, 90, 10, 35)>
+    <InlineData(3, 70, 20, 80)>
+    Sub IrrigationMethod_SetsPresets(method As Integer, uc As Decimal, loss As Decimal, depletion As Decimal)
         Dim f As crop_data = Open()
         ShowTab(f, 3)
-        f.irrig_type_num_cb.SelectedIndex = 3
-        Assert.Equal({70D, 20D, 80D}, {f.UC_nad.Value, f.app_loss_nad.Value, f.ad_nad.Value})
+        f.irrig_type_num_cb.SelectedIndex = (method + 1) Mod 4
+        f.irrig_type_num_cb.SelectedIndex = method
+        Assert.Equal({uc, loss, depletion}, {f.UC_nad.Value, f.app_loss_nad.Value, f.ad_nad.Value})
     End Sub
 
     <Fact>
@@ -143,6 +148,9 @@ Public Class JobTests
         f.motor_clb.SelectedIndex = 1
         Assert.Equal({2}, f.desal_clb.CheckedIndices.Cast(Of Integer))
         Assert.Equal({1}, f.motor_clb.CheckedIndices.Cast(Of Integer))
+        f.Button8.PerformClick()
+        ' Sea water desalination energy per m3 and the diesel motor's efficiency.
+        Assert.Equal({11.0F, 0.4F}, {f.cw, f.eff_motor})
     End Sub
 
     <Fact>

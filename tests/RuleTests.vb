@@ -1,0 +1,122 @@
+Imports Crop_ET
+
+''' <summary>The rules and branches that the jobs rest on.</summary>
+Public Class RuleTests
+
+    <Fact>
+    Sub PenmanMonteith_RadiationAndVapourPressure_OnKnownDays()
+        ' FAO-56 example 18: Uccle, 6 July, 50°48' N, 100 m, gives 3.9 mm/day.
+        analyze_weather.latitude_deg = 50.8F : analyze_weather.altitude = 100
+        analyze_weather_mean.latitude_deg = 50.8F : analyze_weather_mean.altitude = 100
+        Dim et0 As Single, et0_mean As Single
+        analyze_weather.ET0_PM_FAO(187, 21.5F, 12.3F, 22.07F, 2.078F, 1.409F, et0)
+        analyze_weather_mean.ET0_PM_FAO(187, 21.5F, 12.3F, 22.07F, 2.078F, 1.409F, et0_mean)
+        Assert.Equal(3.9, et0, 1)
+        Assert.Equal(3.9, et0_mean, 1)
+        ' FAO-56 example 8: 20° S on 3 September gives 32.2 MJ/m2/day.
+        Assert.InRange(analyze_weather.RS_EXTRA(-20, 246), 31.7, 32.7)
+        Assert.InRange(analyze_weather_mean.RS_EXTRA(-20, 246), 31.7, 32.7)
+        Assert.Equal(0.617, analyze_weather.es(0), 3)
+        Assert.Equal(2.34, analyze_weather_mean.es(20), 2)
+    End Sub
+
+    <Fact>
+    Sub Runoff_CurveNumber()
+        Dim pe As Single
+        ' CN 80: S = 63.5 mm, so 30 mm of rain lose 3.7 mm.
+        analyze_weather.RUNOFF(30, 80, pe)
+        Assert.Equal(26.3, pe, 1)
+        ' Below 0.2 S nothing runs off.
+        analyze_weather.RUNOFF(10, 80, pe)
+        Assert.Equal(10.0F, pe)
+        analyze_weather.RUNOFF(30, 100, pe)
+        Assert.Equal(0.0F, pe)
+    End Sub
+
+    <Fact>
+    Sub Diames_DayOfYearToDayAndMonth()
+        Dim day As Integer, month As Integer
+        analyze_weather.diames(60, day, month)
+        Assert.Equal({1, 3}, {day, month})
+        analyze_weather.diames(0, day, month)
+        Assert.Equal({1, 1}, {day, month})
+        analyze_weather_mean.diames(365, day, month)
+        Assert.Equal({31, 12}, {day, month})
+        analyze_weather_mean.diames(32, day, month)
+        Assert.Equal({1, 2}, {day, month})
+    End Sub
+
+    <Fact>
+    Sub Normal01_LowerTailProbability()
+        Dim p As Single
+        analyze_weather.normal_01(0, p)
+        Assert.Equal(0.5, p, 3)
+        analyze_weather.normal_01(1.96F, p)
+        Assert.Equal(0.975, p, 3)
+        analyze_weather_mean.normal_01(-1, p)
+        Assert.Equal(0.159, p, 3)
+    End Sub
+
+    <Fact>
+    Sub Selectionsort_SortsOnlyTheRangeInPlace()
+        Dim list As Single() = {9, 5, 3, 8, 1, 0}
+        analyze_weather.Selectionsort(list, 1, 4)
+        Assert.Equal({9.0F, 1, 3, 5, 8, 0}, list)
+        list = {9, 5, 3, 8, 1, 0}
+        analyze_weather_mean.Selectionsort(list, 1, 4)
+        Assert.Equal({9.0F, 1, 3, 5, 8, 0}, list)
+    End Sub
+
+    <Fact>
+    Sub CropWithoutBaseCycle_GetsDefaultRow()
+        Dim f As crop_data = Open()
+        f.ComboBox1.SelectedItem = "Alfalfa"
+        Assert.Equal(1, f.cycle_dgv.RowCount)
+        Assert.Equal({1.0, 12, 30, 45, 45, 30, 150}, {3, 4, 5, 6, 7, 8, 9}.Select(Function(c) Cell(f.cycle_dgv, c, 0)))
+    End Sub
+
+    <Fact>
+    Sub SouthernHemisphere_ShiftsSowingMonthsBySix()
+        Dim f As crop_data = Open()
+        f.CheckBox1.Checked = True
+        f.ComboBox1.SelectedItem = "Maize"
+        ' April to May becomes October to November; December to January wraps to June to July.
+        Assert.Equal({10.0, 11}, {Cell(f.cycle_dgv, 3, 0), Cell(f.cycle_dgv, 4, 0)})
+        Assert.Equal({6.0, 7}, {Cell(f.cycle_dgv, 3, 1), Cell(f.cycle_dgv, 4, 1)})
+    End Sub
+
+    <Fact>
+    Sub DepletingSoilWater_LowersRequirementByStoredWater()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
+        Pattern(f, "Maize")
+        CalculateET(f, weather)
+        f.deplete_cb.Checked = True
+        f.Button20.PerformClick()
+        ' Maize roots reach 1.5 m; loam holds 150 mm/m.
+        Assert.Equal(Cell(f.output, 5, 0) - 225, Cell(f.output, 5, 1), 0)
+        Assert.Equal(Cell(f.output, 2, 0), Cell(f.output, 2, 1))
+    End Sub
+
+    <Fact>
+    Sub ZeroRequirement_GivesFullYieldAndBlankProductivity()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Argentina", "Buenos Aires", 3)
+        Pattern(f, "Wheat")
+        ' A pattern crop whose cycle grid holds fewer rows than the pattern.
+        Pattern(f, "Alfalfa")
+        ShowTab(f, 2)
+        f.soil_type_clb.SelectedIndex = 5
+        f.deplete_cb.Checked = True
+        CalculateET(f, weather)
+        Assert.Equal(0.0, Cell(f.output, 5, 1))
+        ShowTab(f, 3)
+        f.Button8.PerformClick()
+        Assert.Equal("Alfalfa", f.result_dgv(0, 1).Value)
+        Assert.Equal({0.0, 0}, {Cell(f.result_dgv, 1, 1), Cell(f.result_dgv, 2, 1)})
+        Assert.Equal(Cell(f.output, 6, 1), Cell(f.result_dgv, 5, 1))
+        Assert.Equal({"", ""}, {f.result_dgv(3, 1).Value, f.result_dgv(11, 1).Value})
+        Assert.Equal({"Wheat", "Alfalfa", "Wheat", "Alfalfa"}, File.ReadAllLines("out_year_all_crops.csv").Skip(1).Select(Function(l) l.Split(","c)(0)))
+    End Sub
+
+End Class
