@@ -86,6 +86,18 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub UsFormat_GeneratesAndReadsMonthFirstDates()
+        Dim f As crop_data = Open()
+        f.date_format_us_cb.Checked = True
+        Dim weather As String = GenerateWeather(f, "Egypt", "Cairo", 2)
+        Assert.StartsWith("12/31/2002,", File.ReadAllLines(Path.Combine("weather", weather)).Last())
+        Pattern(f, "Cotton")
+        CalculateET(f, weather)
+        Assert.InRange(Cell(f.output, 3, 0), 1000, 1600)
+        Assert.Equal("1/1-1/7,1/5", File.ReadAllLines("out_et0.csv")(1).Substring(0, 11))
+    End Sub
+
+    <Fact>
     Sub DepletingSoilWater_LowersRequirementByStoredWater()
         Dim f As crop_data = Open()
         Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
