@@ -95,6 +95,15 @@ Module Driver
         f.Button20.PerformClick()
     End Sub
 
+    ''' <summary>Jobs 2 to 10 for maize on three years of weather for Sevilla.</summary>
+    Function MaizeAtSevilla() As crop_data
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
+        Pattern(f, "Maize")
+        CalculateET(f, weather)
+        Return f
+    End Function
+
     Function Cell(grid As DataGridView, col As Integer, row As Integer) As Double
         Return Val(grid(col, row).Value)
     End Function

@@ -103,10 +103,7 @@ Public Class JobTests
 
     <Fact>
     Sub CalculateET_FillsOutputAndWritesFiles()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
-        Pattern(f, "Maize")
-        CalculateET(f, weather)
+        Dim f As crop_data = MaizeAtSevilla()
         Assert.Equal(1, f.output.RowCount)
         Dim yieldMax As Double = Cell(f.output, 1, 0), et As Double = Cell(f.output, 2, 0), et0 As Double = Cell(f.output, 3, 0)
         Assert.InRange(et0, 700, 1100)
@@ -155,10 +152,7 @@ Public Class JobTests
 
     <Fact>
     Sub Irrigation_FillsResultsAndWritesFiles()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
-        Pattern(f, "Maize")
-        CalculateET(f, weather)
+        Dim f As crop_data = MaizeAtSevilla()
         ShowTab(f, 3)
         f.Button8.PerformClick()
         Assert.Equal(2, f.result_dgv.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))

@@ -99,10 +99,7 @@ Public Class RuleTests
 
     <Fact>
     Sub DepletingSoilWater_LowersRequirementByStoredWater()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
-        Pattern(f, "Maize")
-        CalculateET(f, weather)
+        Dim f As crop_data = MaizeAtSevilla()
         f.deplete_cb.Checked = True
         f.Button20.PerformClick()
         ' Maize roots reach 1.5 m; loam holds 150 mm/m.
