@@ -760,7 +760,7 @@ Module analyze_weather
                             kc_doy(ii, doy) = kcmax
                             fp(ii, doy) = ((kc_doy(ii, doy) - 0.3) / crop_data.k_fp(ii))
                         Else
-                            kc_doy(ii, doy) = kcr + (ik / z2) * (kcmax - kcend)
+                            kc_doy(ii, doy) = kcr + (ik / z2) * (kcmax - kcr)
                             fp(ii, doy) = 0.1 + (ik / z2) * (kcmax - 0.3) / crop_data.k_fp(ii)
                         End If
                     Next ik

@@ -611,6 +611,7 @@ Module analyze_weather_mean
                     If ii = 1 Then
                         fp(j, dayn) = 0.1
                         kc_ini_x = kc_ini
+                        kc_doy(j, dayn) = kc_ini
                     ElseIf ii = 4 Then
                         ' Late-season Kc falls linearly from kcmax to kcend. Example: kcmax 1.15,
                         ' kcend 0.35, l_late 20 and jd 10 give 0.75.
@@ -620,7 +621,7 @@ Module analyze_weather_mean
                         kc_doy(j, dayn) = kcmax
                         fp(j, dayn) = (kc_doy(j, dayn) - 0.3) / crop_data.k_fp(j)
                     Else
-                        kc_doy(j, dayn) = kc_ini_x + jd / l_dev * (kcmax - kcend)
+                        kc_doy(j, dayn) = kc_ini_x + jd / l_dev * (kcmax - kc_ini_x)
                         fp(j, dayn) = 0.1 + jd / l_dev * (kcmax - 0.3) / crop_data.k_fp(j)
                     End If
                     If dayn > 365 Then

@@ -273,7 +273,10 @@ Partial Public Class crop_data
         k_yield(ncr) = k_y(n_selected)
         zr_max(ncr) = z_root(n_selected)
         k_fp(ncr) = k_f(n_selected)
-
+        ' The slot takes the base temperature of the row's cycle; the default row has none.
+        For i = 1 To n_crop_b
+            If name_crop_b(i) = cycle_dgv(0, a).Value And latin_name_b(i) = latin_name(n_selected) Then tbase(ncr) = tb(i)
+        Next
 
 
     End Sub

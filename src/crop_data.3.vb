@@ -348,6 +348,7 @@ Partial Public Class crop_data
             Next
             cycle_dgv.Rows.Clear()
             cycle_dgv.Refresh()
+            npob = 0
 
 
             For p = 1 To n_crop_b
@@ -368,8 +369,6 @@ Partial Public Class crop_data
                     End If
                     cycle_dgv.Rows.Add(name_crop_b(p), climate(p), obs(p), Str(s1), Str(s2), Str(dur_a(p)), Str(dur_b(p)), Str(dur_c(p)), Str(dur_d(p)), Str(kyield_cycle))
                     npob = npob + 1
-                    ' tbase follows the listed cycles in order, counted by npob.
-                    tbase(npob) = tb(p)
 
                 End If
             Next

@@ -76,6 +76,26 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub PickingCropsManyTimes_StillListsCycles()
+        Dim f As crop_data = Open()
+        For Each crop As String In Enumerable.Repeat(f.ComboBox1.Items.Cast(Of String).ToList(), 3).SelectMany(Function(l) l)
+            f.ComboBox1.SelectedItem = crop
+        Next
+        f.ComboBox1.SelectedItem = "Potato"
+        Assert.Equal(2, f.cycle_dgv.RowCount)
+    End Sub
+
+    <Fact>
+    Sub PatternSlots_HoldTheirCycleBaseTemperature()
+        Dim f As crop_data = Open()
+        For Each crop As String In {"Maize", "Wheat", "Potato"}
+            f.ComboBox1.SelectedItem = crop
+            ClickCell(f.cycle_dgv, 10, 0)
+        Next
+        Assert.Equal({10.0F, 0, 7}, {f.tbase(1), f.tbase(2), f.tbase(3)})
+    End Sub
+
+    <Fact>
     Sub SouthernHemisphere_ShiftsSowingMonthsBySix()
         Dim f As crop_data = Open()
         f.CheckBox1.Checked = True
@@ -95,6 +115,28 @@ Public Class RuleTests
         CalculateET(f, weather)
         Assert.InRange(Cell(f.output, 3, 0), 1000, 1600)
         Assert.Equal("1/1-1/7,1/5", File.ReadAllLines("out_et0.csv")(1).Substring(0, 11))
+    End Sub
+
+    <Fact>
+    Sub CropCoefficient_RisesByEqualStepsFromInitialToKcMid()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
+        Pattern(f, "Maize")
+        Array.Clear(analyze_weather_mean.kc_doy, 0, analyze_weather_mean.kc_doy.Length)
+        Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
+        CalculateET(f, weather)
+        ' Maize is sown on day 90 with Kc mid 1.2; mean weather keeps the 30 initial days.
+        Assert.All(Enumerable.Range(91, 30), Sub(day) Assert.Equal(analyze_weather_mean.kc_doy(1, 91), analyze_weather_mean.kc_doy(1, day)))
+        For Each kc As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy}
+            Dim d As Integer = 91, rises As New List(Of Single)
+            Do While kc(1, d + 1) >= kc(1, d)
+                If kc(1, d + 1) > kc(1, d) Then rises.Add(kc(1, d + 1) - kc(1, d))
+                d += 1
+            Loop
+            Assert.True(kc(1, 91) > 0)
+            Assert.Equal(1.2, kc(1, d), 4)
+            Assert.All(rises, Sub(r) Assert.Equal(rises(0), r, 4))
+        Next
     End Sub
 
     <Fact>
