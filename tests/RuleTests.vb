@@ -119,12 +119,9 @@ Public Class RuleTests
 
     <Fact>
     Sub CropCoefficient_RisesByEqualStepsFromInitialToKcMid()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
-        Pattern(f, "Maize")
         Array.Clear(analyze_weather_mean.kc_doy, 0, analyze_weather_mean.kc_doy.Length)
         Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
-        CalculateET(f, weather)
+        MaizeAtSevilla()
         ' Maize is sown on day 90 with Kc mid 1.2; mean weather keeps the 30 initial days.
         Assert.All(Enumerable.Range(91, 30), Sub(day) Assert.Equal(analyze_weather_mean.kc_doy(1, 91), analyze_weather_mean.kc_doy(1, day)))
         For Each kc As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy}
