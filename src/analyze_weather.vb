@@ -630,7 +630,7 @@ Module analyze_weather
         For ii = 1 To crop_data.n_rotation
 
             ' Example: CN2 = 80 gives Ia = 66.5 and CNIIm = 73.25.
-            CNIIm = crop_data.CN2(ii, crop_data.HYDRO_GROUP(crop_data.soil_type_clb.SelectedIndex + 1))
+            CNIIm = crop_data.CN2(crop_data.n_crop_rot(ii), crop_data.HYDRO_GROUP(crop_data.soil_type_clb.SelectedIndex + 1))
             Ia = -4.7 + 0.89 * CNIIm
             S = Max(0.0, Ia)
             CNIIm = 0.5 * (CNIIm + S)

@@ -15,7 +15,7 @@ Partial Public Class crop_data
     Dim name_station(4500) As String
     Dim country_station(4500) As String
     Dim crops_per_type(90) As Integer
-    Dim n_crop_rot(20) As Integer
+    Public n_crop_rot(20) As Integer
     Dim burning(20) As Integer
     Dim cv(200) As Integer
     Dim nrep(20) As Integer
@@ -266,6 +266,7 @@ Partial Public Class crop_data
         rue_pot(ncr) = rue_max(n_selected)
         hi_pot(ncr) = hi_est(n_selected)
         name_crop_c(ncr) = ComboBox1.SelectedItem
+        n_crop_rot(ncr) = n_selected
         eceu_coef(ncr) = eceu(n_selected)
         ' bs and dm_h are stored as percentages, while the crop slot keeps fractions.
         bs_coef(ncr) = bs(n_selected) / 100

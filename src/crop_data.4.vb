@@ -450,10 +450,10 @@ Partial Public Class crop_data
                             et_a = analyze_weather_mean.et_season(i, 0)
 
                         End If
-                        ' Above the threshold eceu, yield falls linearly with slope k_s. The
+                        ' Above the threshold eceu_coef, yield falls linearly with slope k_s. The
                         ' water-stress factor ky * (1 - ETa/ETm) applies in both branches.
-                        If ecs_n > eceu(i) Then
-                            lr_n = (1 - k_s * (ecs_n - eceu(i))) * yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                        If ecs_n > eceu_coef(i) Then
+                            lr_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
 
                         Else
 
@@ -623,8 +623,8 @@ Partial Public Class crop_data
                                     et_a = analyze_weather_mean.et_season(i, 0)
 
                                 End If
-                                If ecs_n > eceu(i) Then
-                                    lr_n = (1 - k_s * (ecs_n - eceu(i))) * yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                                If ecs_n > eceu_coef(i) Then
+                                    lr_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
 
                                 Else
 

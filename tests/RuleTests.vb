@@ -96,6 +96,27 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub PatternSlots_UseTheirCropsSalinityThresholdAndCurveNumbers()
+        ' Barley alone, then third after Maize and Wheat, on the same weather and saline water.
+        Dim seen As New List(Of Double())
+        For Each crops As String() In {New String() {"Barley"}, New String() {"Maize", "Wheat", "Barley"}}
+            Dim f As crop_data = Open()
+            Dim weather As String = GenerateWeather(f, "Spain", "Madrid", 4)
+            For Each crop As String In crops
+                Pattern(f, crop)
+            Next
+            CalculateET(f, weather)
+            ShowTab(f, 3)
+            f.ecw_nad.Value = 6
+            f.ec_i_nad.Value = 6
+            f.Button8.PerformClick()
+            Dim slot As Integer = crops.Length
+            seen.Add({analyze_weather.sum_pe_cn_seasonb(slot, 1), analyze_weather.sum_pe_cn_seasonb(slot, 2), analyze_weather.sum_pe_cn_seasonb(slot, 3), Cell(f.result_dgv, 5, slot - 1)})
+        Next
+        Assert.Equal(seen(0), seen(1))
+    End Sub
+
+    <Fact>
     Sub SouthernHemisphere_ShiftsSowingMonthsBySix()
         Dim f As crop_data = Open()
         f.CheckBox1.Checked = True
