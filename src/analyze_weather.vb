@@ -741,7 +741,7 @@ Module analyze_weather
                 doy = doy_start
                 year2 = year
                 For jj = 1 To 4   'estimating (Kc,fp) each step
-                    For ik As Single = 1 To y_par1(ii, year2, jj)  'days of any step
+                    For ik As Single = 1 To y_par1(ii, year, jj)  'days of any step
                         doy = doy + 1
                         If doy > 365 Then
                             doy = doy - 365
@@ -795,14 +795,14 @@ Module analyze_weather
                         End If
                         ' Int rounds down, so doy 1 gives week 0 and doy 2 to 8 give week 1.
                         week = Int((doy - 2) / 7) + 1
-                        et_doy(ii, doy) = kc_doy(ii, doy) * y(year, doy, 10)
-                        et_week(ii, week) = et_week(ii, week) + y(year, doy, 10)
+                        et_doy(ii, doy) = kc_doy(ii, doy) * y(year2, doy, 10)
+                        et_week(ii, week) = et_week(ii, week) + y(year2, doy, 10)
                         et_acum = et_acum + et_doy(ii, doy)
-                        et0_acum = et0_acum + y(year, doy, 10)
+                        et0_acum = et0_acum + y(year2, doy, 10)
                         ' 0.45 of global radiation is counted as photosynthetically active,
                         ' weighted by cover fp.
-                        par_acum = par_acum + 0.45 * y(year, doy, 4) * fp(ii, doy)
-                        sum_par = sum_par + 0.45 * y(year, doy, 4)
+                        par_acum = par_acum + 0.45 * y(year2, doy, 4) * fp(ii, doy)
+                        sum_par = sum_par + 0.45 * y(year2, doy, 4)
                         pe = 0.0
                         If y(year2, doy, 5) > 0.0 Then
                             RUNOFF(y(year2, doy, 5), CNIIm, pe)

@@ -580,6 +580,7 @@ Module analyze_weather_mean
             For jd As Integer = 1 To crop_data.zt(1, j)
                 dayn = dayn + 1
                 et0_ini = et0_ini + et0_day(dayn) / crop_data.zt(1, j)
+                If dayn > 365 Then dayn = dayn - 365
             Next jd
             If ce > et0_ini Then
                 tp = (ce / et0_ini) ^ 2

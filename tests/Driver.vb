@@ -67,7 +67,7 @@ Module Driver
         f.ListBox6.SelectedItem = station
         f.NumericUpDown8.Value = years
         Dim gen As String = Path.Combine(CurDir(), station & "_gen.csv")
-        Dim lastYear As String = (2000 + years).ToString()
+        Dim lastYear As String = (1999 + years).ToString()
         Answering(Sub() f.Button18.PerformClick(),
                   Function()
                       Try

@@ -77,8 +77,8 @@ Public Class JobTests
         Assert.Equal({"input.dat", "weather"}, Directory.GetFileSystemEntries(".").Select(Function(p) Path.GetFileName(p)).OrderBy(Function(p) p))
         Assert.Equal({"Madrid_mon.csv", " 2", " 3.5", " 0", " 1"}, File.ReadAllLines("input.dat"))
         Dim days As String() = File.ReadAllLines(Path.Combine("weather", "Madrid_gen.csv"))
-        Assert.Equal(1 + 365 * 2, days.Length)
-        Assert.StartsWith("31/12/2002,", days.Last())
+        Assert.Equal(1 + 366 + 365, days.Length)
+        Assert.StartsWith("31/12/2001,", days.Last())
         Assert.Equal({"Madrid_gen.csv"}, f.ListBox7.Items.Cast(Of String))
     End Sub
 

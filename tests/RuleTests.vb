@@ -131,7 +131,7 @@ Public Class RuleTests
         Dim f As crop_data = Open()
         f.date_format_us_cb.Checked = True
         Dim weather As String = GenerateWeather(f, "Egypt", "Cairo", 2)
-        Assert.StartsWith("12/31/2002,", File.ReadAllLines(Path.Combine("weather", weather)).Last())
+        Assert.StartsWith("12/31/2001,", File.ReadAllLines(Path.Combine("weather", weather)).Last())
         Pattern(f, "Cotton")
         CalculateET(f, weather)
         Assert.InRange(Cell(f.output, 3, 0), 1000, 1600)
@@ -155,6 +155,42 @@ Public Class RuleTests
             Assert.Equal(1.2, kc(1, d), 4)
             Assert.All(rises, Sub(r) Assert.Equal(rises(0), r, 4))
         Next
+    End Sub
+
+    <Fact>
+    Sub SeasonsPastNewYear_GiveNumbersOnShortSeries()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Spain", "Madrid", 3)
+        Pattern(f, "Wheat")
+        Pattern(f, "Wheat")
+        ShowTab(f, 0)
+        f.Crop_info(1, 1).Value = 350
+        f.Button2.PerformClick()
+        CalculateET(f, weather)
+        Assert.Equal(2, f.output.RowCount)
+        Assert.All((From row In f.output.Rows.Cast(Of DataGridViewRow) From c In Enumerable.Range(1, 6) Select figure = CStr(row.Cells(c).Value)).ToList(),
+                   Sub(figure) Assert.DoesNotContain("NaN", figure))
+    End Sub
+
+    <Fact>
+    Sub SeasonPastNewYear_ReadsTheNewYearsWeather()
+        Dim f As crop_data = Open({"Madrid_gen.csv"})
+        ' Three years alike by day of year, but the first half of the third is 8 degrees warmer.
+        Dim lines As New List(Of String) From {"date,Rs,Tmax,Tmin,Rain,U2,ea"}
+        Dim day As New Date(2000, 1, 1)
+        Do While day.Year < 2003
+            Dim t As Double = 15 - 8 * Math.Cos(2 * Math.PI * (day.DayOfYear - 15) / 365) + If(day.Year = 2002 And day.Month <= 6, 8, 0)
+            lines.Add(String.Join(",", day.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), Str(8 + t / 2), Str(t + 6), Str(t - 6), If(day.Day Mod 6 = 0, "5", "0"), "2", "1"))
+            day = day.AddDays(1)
+        Loop
+        File.WriteAllText(Path.Combine("weather", "Madrid_gen.csv"), String.Join(vbLf, lines) & vbLf)
+        Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
+        Pattern(f, "Wheat")
+        CalculateET(f, "Madrid_gen.csv")
+        Assert.True(analyze_weather.et0_seasonb(1, 2) > analyze_weather.et0_seasonb(1, 1))
+        ' Season 2's Kc from sowing on day 304: once at its peak it only falls, to the season's end.
+        Dim kc As List(Of Single) = (From d In Enumerable.Range(305, 365) Select analyze_weather.kc_doy(1, (d - 1) Mod 365 + 1)).TakeWhile(Function(k) k > 0).ToList()
+        Assert.All(Enumerable.Range(kc.IndexOf(kc.Max()) + 1, kc.Count - kc.IndexOf(kc.Max()) - 1), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
     End Sub
 
     <Fact>

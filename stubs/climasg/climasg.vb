@@ -5,7 +5,7 @@
 ' climasg.exe and dd/MM/yyyy under any other name (climasg_int.exe).
 Module climasg
 
-    Const first_year As Integer = 2001
+    Const first_year As Integer = 2000
     ' Share of the monthly mean radiation that a wet day receives.
     Const wet_radiation As Double = 0.6
 
