@@ -132,6 +132,7 @@ Module analyze_weather
             Next ii
             week = week + 1
         Loop While week < 53
+        Array.Clear(cwr_week, 0, cwr_week.Length)
 
         ' The split is on Environment.NewLine only. lines(0) is the header and lines(1) the first
         ' data row.

@@ -615,15 +615,15 @@ Partial Public Class crop_data
             e_ind_fix = ei_sprinkler
         End If
 
-        ' Grid rows are 0-based and crop arrays 1-based, hence iindex - 1. The output grid must
-        ' already hold at least n_rotation rows from Button20.
+        ' Grid rows are 0-based and crop arrays 1-based. The last n_rotation rows of the output
+        ' grid are those of the latest Button20.
         For iindex = 1 To n_rotation
-            yb(iindex) = output(6, iindex - 1).Value.ToString()
+            yb(iindex) = output(6, output.RowCount - n_rotation + iindex - 1).Value.ToString()
 
             ' Ratio of the target yield in column 6 to the maximum in column 1, divided by 0.75
             ' because Button20 fills column 6 with 0.75 × maximum. An untouched target gives 1.
             ' Example: maximum 8000, target typed as 7200 gives 7200 / 8000 / 0.75 = 1.2.
-            y_factor_crop(iindex) = yb(iindex) / output(1, iindex - 1).Value.ToString() / 0.75
+            y_factor_crop(iindex) = yb(iindex) / output(1, output.RowCount - n_rotation + iindex - 1).Value.ToString() / 0.75
         Next iindex
 
         ' Runs after yb and y_factor_crop are set and before the loops below read
@@ -831,7 +831,7 @@ Partial Public Class crop_data
         analyze_weather_mean.Main()
         For i = 1 To n_rotation
             ' Column 6 starts as 0.75 × maximum yield, and Button8 divides by the same 0.75 to get
-            ' y_factor_crop. Rows are appended on every click, and Button8 reads only the first
+            ' y_factor_crop. Rows are appended on every click, and Button8 reads the last
             ' n_rotation rows.
             output.Rows.Add(name_crop_c(i), Str(Math.Round(analyze_weather_mean.yield_max(i, 0))), Str(Math.Round(analyze_weather_mean.et_season(i, 0))), Str(Math.Round(analyze_weather_mean.et0_season(i, 0))), Str(Math.Round(analyze_weather_mean.pree_season(i, 0))), Str(Math.Round(analyze_weather_mean.cwr_season(i, 0))), Math.Round(0.75 * analyze_weather_mean.yield_max(i, 0)))
             nrep(i) = 1

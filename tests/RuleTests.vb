@@ -194,6 +194,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub CalculatingAgain_KeepsWeeklyRequirementAndIrrigatesTheLatestRows()
+        Dim f As crop_data = MaizeAtSevilla()
+        Dim weekly As String = File.ReadAllText("out_dist_function_CWR_crop_ 1.csv")
+        f.Button20.PerformClick()
+        Assert.Equal(weekly, File.ReadAllText("out_dist_function_CWR_crop_ 1.csv"))
+        CalculateET(f, GenerateWeather(f, "USA", "Fresno", 3))
+        f.output(6, 2).Value = 9000
+        ShowTab(f, 3)
+        f.Button8.PerformClick()
+        Assert.Equal(9000.0, Cell(f.result_dgv, 4, 0))
+    End Sub
+
+    <Fact>
     Sub DepletingSoilWater_LowersRequirementByStoredWater()
         Dim f As crop_data = MaizeAtSevilla()
         f.deplete_cb.Checked = True
