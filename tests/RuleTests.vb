@@ -190,7 +190,8 @@ Public Class RuleTests
         Assert.True(analyze_weather.et0_seasonb(1, 2) > analyze_weather.et0_seasonb(1, 1))
         ' Season 2's Kc from sowing on day 304: once at its peak it only falls, to the season's end.
         Dim kc As List(Of Single) = (From d In Enumerable.Range(305, 365) Select analyze_weather.kc_doy(1, (d - 1) Mod 365 + 1)).TakeWhile(Function(k) k > 0).ToList()
-        Assert.All(Enumerable.Range(kc.IndexOf(kc.Max()) + 1, kc.Count - kc.IndexOf(kc.Max()) - 1), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
+        Dim peak As Integer = kc.IndexOf(kc.Max())
+        Assert.All(Enumerable.Range(peak + 1, kc.Count - peak - 1), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
     End Sub
 
     <Fact>
