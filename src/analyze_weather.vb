@@ -814,7 +814,7 @@ Module analyze_weather
                         ' Only positive daily deficits are added, so a wet day never lowers the
                         ' weekly need.
                         If kc_doy(ii, doy) * y(year2, doy, 10) - pe > 0.0 Then
-                            cwr_week(ii, year2, week) = cwr_week(ii, year2, week) + kc_doy(ii, doy) * y(year2, doy, 10) - pe
+                            cwr_week(ii, year, week) = cwr_week(ii, year, week) + kc_doy(ii, doy) * y(year2, doy, 10) - pe
                         End If
                     Next ik
                 Next jj
@@ -830,8 +830,8 @@ Module analyze_weather
                         week = week - 52
                         year2 = year2 + 1
                     End If
-                    If cwr_week(ii, year2, week) < 0.0 Then cwr_week(ii, year2, week) = 0.0
-                    pre_av = pre_av + cwr_week(ii, year2, week)
+                    If cwr_week(ii, year, week) < 0.0 Then cwr_week(ii, year, week) = 0.0
+                    pre_av = pre_av + cwr_week(ii, year, week)
                 Next week_d
                 week = week_r - 1
                 year2 = year
@@ -844,8 +844,8 @@ Module analyze_weather
                     If crop_data.deplete_cb.Checked = True Then
                         ' Spreads wdm over the weeks in proportion: pre_av = 400 and wdm = 80
                         ' scale each week by 0.8. When wdm exceeds pre_av, the weeks go to 0.
-                        cwr_week(ii, year2, week) = cwr_week(ii, year2, week) * (pre_av - wdm) / pre_av
-                        If cwr_week(ii, year2, week) < 0.0 Then cwr_week(ii, year2, week) = 0.0
+                        cwr_week(ii, year, week) = cwr_week(ii, year, week) * (pre_av - wdm) / pre_av
+                        If cwr_week(ii, year, week) < 0.0 Then cwr_week(ii, year, week) = 0.0
                     End If
                 Next week_d
 

@@ -512,7 +512,7 @@ Module analyze_weather_mean
                 n_days = 0
                 For jd As Integer = 1 To crop_data.zt(ii, j)
                     dayn = dayn + 1
-                    For yrx = 1 To ncm
+                    For yrx = 1 To yr_last - yr_first + 1
                         ' A wet day has more than 2 mm of rain. fw is the share of wet days over
                         ' all years in the phase.
                         If rs_x(yrx, dayn, 5) > 2 Then
@@ -630,9 +630,7 @@ Module analyze_weather_mean
                     End If
                 Next jd
             Next ii
-        Next j
 
-        For j = 1 To crop_data.n_rotation
             doy_start = crop_data.start_doy(j)
             dayn = doy_start
             sum_et = 0

@@ -104,6 +104,21 @@ Module Driver
         Return f
     End Function
 
+    ''' <summary>
+    ''' Writes a daily weather file for 2000 to 2002 into weather/, as the generator lays it out: a
+    ''' mean temperature that follows the seasons, plus warming(day), and rain(day) mm.
+    ''' </summary>
+    Sub WriteWeather(name As String, warming As Func(Of Date, Double), rain As Func(Of Date, Double))
+        Dim lines As New List(Of String) From {"date,Rs,Tmax,Tmin,Rain,U2,ea"}
+        Dim day As New Date(2000, 1, 1)
+        Do While day.Year < 2003
+            Dim t As Double = 15 - 8 * Math.Cos(2 * Math.PI * (day.DayOfYear - 15) / 365) + warming(day)
+            lines.Add(String.Join(",", day.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), Str(8 + t / 2), Str(t + 6), Str(t - 6), Str(rain(day)), "2", "1"))
+            day = day.AddDays(1)
+        Loop
+        File.WriteAllText(Path.Combine("weather", name), String.Join(vbLf, lines) & vbLf)
+    End Sub
+
     Function Cell(grid As DataGridView, col As Integer, row As Integer) As Double
         Return Val(grid(col, row).Value)
     End Function

@@ -176,14 +176,7 @@ Public Class RuleTests
     Sub SeasonPastNewYear_ReadsTheNewYearsWeather()
         Dim f As crop_data = Open({"Madrid_gen.csv"})
         ' Three years alike by day of year, but the first half of the third is 8 degrees warmer.
-        Dim lines As New List(Of String) From {"date,Rs,Tmax,Tmin,Rain,U2,ea"}
-        Dim day As New Date(2000, 1, 1)
-        Do While day.Year < 2003
-            Dim t As Double = 15 - 8 * Math.Cos(2 * Math.PI * (day.DayOfYear - 15) / 365) + If(day.Year = 2002 And day.Month <= 6, 8, 0)
-            lines.Add(String.Join(",", day.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), Str(8 + t / 2), Str(t + 6), Str(t - 6), If(day.Day Mod 6 = 0, "5", "0"), "2", "1"))
-            day = day.AddDays(1)
-        Loop
-        File.WriteAllText(Path.Combine("weather", "Madrid_gen.csv"), String.Join(vbLf, lines) & vbLf)
+        WriteWeather("Madrid_gen.csv", Function(day) If(day.Year = 2002 And day.Month <= 6, 8, 0), Function(day) If(day.Day Mod 6 = 0, 5, 0))
         Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
         Pattern(f, "Wheat")
         CalculateET(f, "Madrid_gen.csv")
@@ -192,6 +185,31 @@ Public Class RuleTests
         Dim kc As List(Of Single) = (From d In Enumerable.Range(305, 365) Select analyze_weather.kc_doy(1, (d - 1) Mod 365 + 1)).TakeWhile(Function(k) k > 0).ToList()
         Dim peak As Integer = kc.IndexOf(kc.Max())
         Assert.All(Enumerable.Range(peak + 1, kc.Count - peak - 1), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
+    End Sub
+
+    <Fact>
+    Sub WinterWheat_WeeklyRequirementBySeason_GridRowOfItsOwn()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Spain", "Madrid", 6)
+        Pattern(f, "Wheat")
+        CalculateET(f, weather)
+        ' Each of the five seasons sown on day 304 needs water in mid-May, so its 20 % value does.
+        Dim may As String() = File.ReadAllLines("out_dist_function_CWR_crop_ 1.csv").First(Function(l) l.StartsWith("13/5-19/5,")).Split(","c)
+        Assert.True(Val(may(3)) > 0)
+        ' A crop listed after it leaves its grid row as it was.
+        Pattern(f, "Maize")
+        CalculateET(f, weather)
+        Assert.Equal(Enumerable.Range(1, 6).Select(Function(c) Cell(f.output, c, 0)), Enumerable.Range(1, 6).Select(Function(c) Cell(f.output, c, 1)))
+    End Sub
+
+    <Fact>
+    Sub WetDayShare_CountsEveryYearOfTheFile()
+        Dim f As crop_data = Open({"Sevilla_gen.csv"})
+        ' Dry but for a wet April in the last of three years: maize's 30 initial days from 1 April.
+        WriteWeather("Sevilla_gen.csv", Function(day) 0, Function(day) If(day.Year = 2002 And day.Month = 4, 5, 0))
+        Pattern(f, "Maize")
+        CalculateET(f, "Sevilla_gen.csv")
+        Assert.Equal(1 / 3, analyze_weather_mean.fw(1, 1), 4)
     End Sub
 
     <Fact>
