@@ -412,7 +412,7 @@ Partial Public Class crop_data
                     ' negative under deficit and is clamped to 0 only when stored.
                     leaching_fraction = (ad_wr - 10 * cwr(i)) / ad_wr
 
-                    For UCn = uc_wr + UC_INTERVAL / 2 To ad_max - UC_INTERVAL / 2 Step UC_INTERVAL
+                    For UCn = uc_wr + UC_INTERVAL / 2 To ad_max Step UC_INTERVAL
                         ad_wr = (1 - app_loss / 100) * UCn
                         rp_adjusted_n = ad_wr
                         seepage_n = (ad_wr - 10 * cwr(i))
@@ -539,7 +539,7 @@ Partial Public Class crop_data
         Dim ad_max As Single, ad_wr As Single, uc_wr As Single, UC_INTERVAL As Single
         Dim WRn As Single, UCn As Single
         Dim yield_max_n As Single
-        Dim sumap_n As Single
+        Dim suma_n As Single, sumap_n As Single
 
         Dim profit_max As Single
         Dim yield_n_adj As Single
@@ -556,7 +556,7 @@ Partial Public Class crop_data
 
             ' Years 1 to n_years - 1 are written. Each year resets the rotation sums.
             For ic = 1 To analyze_weather.n_years - 1
-                suma_0 = 0
+                suma_n = 0
                 sumap_n = 0
 
                 For i = 1 To n_rotation
@@ -590,7 +590,7 @@ Partial Public Class crop_data
                             ad_wr = WRn * (1 - app_loss / 100)
                             leaching_fraction = (ad_wr - 10 * cwr(i)) / ad_wr
 
-                            For UCn = uc_wr + UC_INTERVAL / 2 To ad_max - UC_INTERVAL / 2 Step UC_INTERVAL
+                            For UCn = uc_wr + UC_INTERVAL / 2 To ad_max Step UC_INTERVAL
                                 ad_wr = (1 - app_loss / 100) * UCn
                                 rp_adjusted_n = ad_wr
                                 seepage_n = (ad_wr - 10 * cwr(i))
@@ -662,10 +662,9 @@ Partial Public Class crop_data
                                 wr_best_n = WRn
                             End If
                         Next
-                        lr_0(i) = lr
                         ' Averages water_required_0 filled by calculate, not this year's wr.
                         ' calculate must run first for wr_rot to hold values.
-                        suma_0 = suma_0 + water_required_0(i) / n_rotation
+                        suma_n = suma_n + water_required_0(i) / n_rotation
                         sumap_n = sumap_n + profit_max / n_rotation
                         wr(i, ic) = wr_best_n
                         profit_crop(i, ic) = profit_max
@@ -674,8 +673,8 @@ Partial Public Class crop_data
                         lr_crop(i, ic) = lr
                     Else
                         wr(i, ic) = 0
-                        profit_crop(i, ic) = price_harvest(i) / 1000 * analyze_weather.yield_max(i, ic)
-                        yield_crop(i, ic) = analyze_weather.yield_max(i, ic)
+                        profit_crop(i, ic) = price_harvest(i) / 1000 * yield_n_adj
+                        yield_crop(i, ic) = yield_n_adj
                         ' Without irrigation, soil salinity is taken as the initial EC.
                         ec_soil_crop(i, ic) = ece_iw
                         lr_crop(i, ic) = 0
@@ -686,7 +685,7 @@ Partial Public Class crop_data
                     ' chosen depth.
                     writer6.WriteLine(name_crop_yearn + "," + Str(ic) + "," + Str(Math.Round(10 * cwr(i))) + "," + Str(Math.Round(wr(i, ic))) + "," + Str(Math.Round(yield_crop(i, ic))) + "," + Str(Math.Round(profit_crop(i, ic))))
                 Next i
-                wr_rot(ic) = suma_0
+                wr_rot(ic) = suma_n
                 profit_rot(ic) = sumap_n
 
             Next

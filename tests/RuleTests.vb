@@ -203,13 +203,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub WetDayShare_CountsEveryYearOfTheFile()
+    Sub WetDayShareOfEveryYear_RowLeachingFractionOfItsOwnWater()
         Dim f As crop_data = Open({"Sevilla_gen.csv"})
         ' Dry but for a wet April in the last of three years: maize's 30 initial days from 1 April.
-        WriteWeather("Sevilla_gen.csv", Function(day) 0, Function(day) If(day.Year = 2002 And day.Month = 4, 5, 0))
+        ' The second year is 6 degrees cooler, so its season grows long and needs more water than
+        ' the mean one.
+        WriteWeather("Sevilla_gen.csv", Function(day) If(day.Year = 2001, -6, 0), Function(day) If(day.Year = 2002 And day.Month = 4, 5, 0))
         Pattern(f, "Maize")
         CalculateET(f, "Sevilla_gen.csv")
         Assert.Equal(1 / 3, analyze_weather_mean.fw(1, 1), 4)
+        ShowTab(f, 3)
+        f.Button8.PerformClick()
+        Dim applied As Double = (1 - f.app_loss_nad.Value / 100) * Cell(f.result_dgv, 2, 0)
+        Assert.Equal(100 * (applied - Cell(f.result_dgv, 1, 0)) / applied, Cell(f.result_dgv, 9, 0), 0)
     End Sub
 
     <Fact>
@@ -236,7 +242,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub ZeroRequirement_GivesFullYieldAndBlankProductivity()
+    Sub ZeroRequirement_GivesFullYieldAndBlankProductivity_AverageOfTheRows()
         Dim f As crop_data = Open()
         Dim weather As String = GenerateWeather(f, "Argentina", "Buenos Aires", 3)
         Pattern(f, "Wheat")
@@ -253,7 +259,30 @@ Public Class RuleTests
         Assert.Equal({0.0, 0}, {Cell(f.result_dgv, 1, 1), Cell(f.result_dgv, 2, 1)})
         Assert.Equal(Cell(f.output, 6, 1), Cell(f.result_dgv, 5, 1))
         Assert.Equal({"", ""}, {f.result_dgv(3, 1).Value, f.result_dgv(11, 1).Value})
-        Assert.Equal({"Wheat", "Alfalfa", "Wheat", "Alfalfa"}, File.ReadAllLines("out_year_all_crops.csv").Skip(1).Select(Function(l) l.Split(","c)(0)))
+        Dim years As String()() = File.ReadAllLines("out_year_all_crops.csv").Skip(1).Select(Function(l) l.Split(","c)).ToArray()
+        Assert.Equal({"Wheat", "Alfalfa", "Wheat", "Alfalfa"}, years.Select(Function(y) y(0)))
+        ' The Average row applies the mean of the crop rows' water.
+        Dim mean As Double = (Cell(f.result_dgv, 2, 0) + Cell(f.result_dgv, 2, 1)) / 2
+        Assert.InRange(Cell(f.result_dgv, 2, 2), mean - 1, mean + 1)
+        ' A year with no need yields that season's Ymax.
+        Dim dry = Enumerable.Range(0, years.Length).Where(Function(k) Val(years(k)(2)) = 0).ToList()
+        Assert.NotEmpty(dry)
+        For Each k As Integer In dry
+            Dim season As String() = File.ReadAllLines("out_year_crop" & Str(k Mod 2 + 1) & ".csv")(Val(years(k)(1))).Split(","c)
+            Assert.InRange(Val(years(k)(4)), Val(season(5)) - 1, Val(season(5)) + 1)
+        Next
+    End Sub
+
+    <Fact>
+    Sub IrrigationOptimum_CountsTenBandsOfEveryCandidate()
+        Dim f As crop_data = Open()
+        Dim weather As String = GenerateWeather(f, "Egypt", "Aswan", 3)
+        Pattern(f, "Cotton")
+        CalculateET(f, weather)
+        ShowTab(f, 3)
+        f.irrig_type_num_cb.SelectedIndex = 3
+        f.Button8.PerformClick()
+        Assert.Equal({10181.0, 41}, {Cell(f.result_dgv, 2, 0), Cell(f.result_dgv, 7, 0)})
     End Sub
 
 End Class
