@@ -822,24 +822,20 @@ Module analyze_weather
                 ' Whole weeks only; a partial last week is left out of pre_av and of the scaling.
                 ndis = Int(icount / 7.0)
                 doy = doy_start
-                year2 = year
                 week = week_r - 1
                 For week_d = 1 To ndis
                     week = week + 1
                     If week > 52 Then
                         week = week - 52
-                        year2 = year2 + 1
                     End If
                     If cwr_week(ii, year, week) < 0.0 Then cwr_week(ii, year, week) = 0.0
                     pre_av = pre_av + cwr_week(ii, year, week)
                 Next week_d
                 week = week_r - 1
-                year2 = year
                 For week_d = 1 To ndis
                     week = week + 1
                     If week > 52 Then
                         week = week - 52
-                        year2 = year2 + 1
                     End If
                     If crop_data.deplete_cb.Checked = True Then
                         ' Spreads wdm over the weeks in proportion: pre_av = 400 and wdm = 80
