@@ -95,13 +95,18 @@ Module Driver
         f.Button20.PerformClick()
     End Sub
 
-    ''' <summary>Jobs 2 to 10 for maize on three years of weather for Sevilla.</summary>
-    Function MaizeAtSevilla() As crop_data
+    ''' <summary>Jobs 2 to 10 for one crop on years of weather generated for a station.</summary>
+    Function CropAtStation(crop As String, country As String, station As String, years As Integer) As crop_data
         Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Sevilla", 3)
-        Pattern(f, "Maize")
+        Dim weather As String = GenerateWeather(f, country, station, years)
+        Pattern(f, crop)
         CalculateET(f, weather)
         Return f
+    End Function
+
+    ''' <summary>Jobs 2 to 10 for maize on three years of weather for Sevilla.</summary>
+    Function MaizeAtSevilla() As crop_data
+        Return CropAtStation("Maize", "Spain", "Sevilla", 3)
     End Function
 
     ''' <summary>

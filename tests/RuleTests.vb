@@ -189,16 +189,13 @@ Public Class RuleTests
 
     <Fact>
     Sub WinterWheat_WeeklyRequirementBySeason_GridRowOfItsOwn()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Spain", "Madrid", 6)
-        Pattern(f, "Wheat")
-        CalculateET(f, weather)
+        Dim f As crop_data = CropAtStation("Wheat", "Spain", "Madrid", 6)
         ' Each of the five seasons sown on day 304 needs water in mid-May, so its 20 % value does.
         Dim may As String() = File.ReadAllLines("out_dist_function_CWR_crop_ 1.csv").First(Function(l) l.StartsWith("13/5-19/5,")).Split(","c)
         Assert.True(Val(may(3)) > 0)
         ' A crop listed after it leaves its grid row as it was.
         Pattern(f, "Maize")
-        CalculateET(f, weather)
+        CalculateET(f, "Madrid_gen.csv")
         Assert.Equal(Enumerable.Range(1, 6).Select(Function(c) Cell(f.output, c, 0)), Enumerable.Range(1, 6).Select(Function(c) Cell(f.output, c, 1)))
     End Sub
 
@@ -275,10 +272,7 @@ Public Class RuleTests
 
     <Fact>
     Sub IrrigationOptimum_CountsTenBandsOfEveryCandidate()
-        Dim f As crop_data = Open()
-        Dim weather As String = GenerateWeather(f, "Egypt", "Aswan", 3)
-        Pattern(f, "Cotton")
-        CalculateET(f, weather)
+        Dim f As crop_data = CropAtStation("Cotton", "Egypt", "Aswan", 3)
         ShowTab(f, 3)
         f.irrig_type_num_cb.SelectedIndex = 3
         f.Button8.PerformClick()
