@@ -529,8 +529,7 @@ Module analyze_weather_mean
         Next j
 
         For j = 1 To crop_data.n_rotation
-            ' Stored water is 70 % of zr_max × ihd for the selected soil. The depletion option
-            ' below subtracts the full product.
+            ' Stored water is 70 % of zr_max × ihd for the selected soil.
             d_store = crop_data.zr_max(j) * crop_data.ihd(crop_data.soil_type_clb.SelectedIndex + 1) * 0.7
             doy_start = crop_data.start_doy(j)
             dayn = doy_start
@@ -688,7 +687,7 @@ Module analyze_weather_mean
             ' stored soil water, and never below zero.
             cwr_season(j, 0) = sum_et - pree_usda_season(j, 0)
             If crop_data.deplete_cb.Checked Then
-                cwr_season(j, 0) = cwr_season(j, 0) - crop_data.zr_max(j) * crop_data.ihd(crop_data.soil_type_clb.SelectedIndex + 1)
+                cwr_season(j, 0) = cwr_season(j, 0) - d_store
             End If
             If cwr_season(j, 0) < 0 Then
                 cwr_season(j, 0) = 0

@@ -233,8 +233,8 @@ Public Class RuleTests
         Dim f As crop_data = MaizeAtSevilla()
         f.deplete_cb.Checked = True
         f.Button20.PerformClick()
-        ' Maize roots reach 1.5 m; loam holds 150 mm/m.
-        Assert.Equal(Cell(f.output, 5, 0) - 225, Cell(f.output, 5, 1), 0)
+        ' The stored water is 70 % of maize's 1.5 m of roots times loam's 150 mm/m: 157.5 mm.
+        Assert.InRange(Cell(f.output, 5, 0) - Cell(f.output, 5, 1), 156.5, 158.5)
         Assert.Equal(Cell(f.output, 2, 0), Cell(f.output, 2, 1))
     End Sub
 
