@@ -762,7 +762,7 @@ Module analyze_weather
                             fp(ii, doy) = ((kc_doy(ii, doy) - 0.3) / crop_data.k_fp(ii))
                         Else
                             kc_doy(ii, doy) = kcr + (ik / z2) * (kcmax - kcr)
-                            fp(ii, doy) = 0.1 + (ik / z2) * (kcmax - 0.3) / crop_data.k_fp(ii)
+                            fp(ii, doy) = 0.1 + (ik / z2) * ((kcmax - 0.3) / crop_data.k_fp(ii) - 0.1)
                         End If
                     Next ik
                 Next jj

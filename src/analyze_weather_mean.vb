@@ -622,7 +622,7 @@ Module analyze_weather_mean
                         fp(j, dayn) = (kc_doy(j, dayn) - 0.3) / crop_data.k_fp(j)
                     Else
                         kc_doy(j, dayn) = kc_ini_x + jd / l_dev * (kcmax - kc_ini_x)
-                        fp(j, dayn) = 0.1 + jd / l_dev * (kcmax - 0.3) / crop_data.k_fp(j)
+                        fp(j, dayn) = 0.1 + jd / l_dev * ((kcmax - 0.3) / crop_data.k_fp(j) - 0.1)
                     End If
                     If dayn > 365 Then
                         dayn = dayn - 365

@@ -139,13 +139,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub CropCoefficient_RisesByEqualStepsFromInitialToKcMid()
-        Array.Clear(analyze_weather_mean.kc_doy, 0, analyze_weather_mean.kc_doy.Length)
-        Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
-        MaizeAtSevilla()
+    Sub CropCoefficientAndCover_RiseByEqualStepsFromInitialToMidSeason()
+        For Each values As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy, analyze_weather_mean.fp, analyze_weather.fp}
+            Array.Clear(values, 0, values.Length)
+        Next
+        Dim f As crop_data = MaizeAtSevilla()
         ' Maize is sown on day 90 with Kc mid 1.2; mean weather keeps the 30 initial days.
         Assert.All(Enumerable.Range(91, 30), Sub(day) Assert.Equal(analyze_weather_mean.kc_doy(1, 91), analyze_weather_mean.kc_doy(1, day)))
-        For Each kc As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy}
+        Dim midCover As Single = (1.2F - 0.3F) / f.k_fp(1)
+        For Each arrays In {(kc:=analyze_weather_mean.kc_doy, fp:=analyze_weather_mean.fp), (kc:=analyze_weather.kc_doy, fp:=analyze_weather.fp)}
+            Dim kc As Single(,) = arrays.kc, fp As Single(,) = arrays.fp
             Dim d As Integer = 91, rises As New List(Of Single)
             Do While kc(1, d + 1) >= kc(1, d)
                 If kc(1, d + 1) > kc(1, d) Then rises.Add(kc(1, d + 1) - kc(1, d))
@@ -154,6 +157,10 @@ Public Class RuleTests
             Assert.True(kc(1, 91) > 0)
             Assert.Equal(1.2, kc(1, d), 4)
             Assert.All(rises, Sub(r) Assert.Equal(rises(0), r, 4))
+            ' The cover reaches the mid-season value on the last development day, and never passes it.
+            Dim lastDevelopmentDay As Integer = Enumerable.Range(91, d - 90).First(Function(day) kc(1, day) > kc(1, d) - 0.0001)
+            Assert.Equal(midCover, fp(1, lastDevelopmentDay), 4)
+            Assert.All(Enumerable.Range(1, 366), Sub(day) Assert.True(fp(1, day) <= midCover + 0.0001))
         Next
     End Sub
 
@@ -276,7 +283,7 @@ Public Class RuleTests
         ShowTab(f, 3)
         f.irrig_type_num_cb.SelectedIndex = 3
         f.Button8.PerformClick()
-        Assert.Equal({10181.0, 41}, {Cell(f.result_dgv, 2, 0), Cell(f.result_dgv, 7, 0)})
+        Assert.Equal({10181.0, 29}, {Cell(f.result_dgv, 2, 0), Cell(f.result_dgv, 7, 0)})
     End Sub
 
 End Class
