@@ -606,10 +606,14 @@ Module analyze_weather
                 [step] = 1
                 sum_tt = 0.0
                 dcount = 0
+                year2 = year
                 Do
                     doy = doy + 1
-                    If doy > 365 Then doy = doy - 365
-                    xdd = y(year, doy, 11) - crop_data.tbase(i_cult_rot)
+                    If doy > 365 Then
+                        doy = doy - 365
+                        year2 = Math.Min(year2 + 1, nyear)
+                    End If
+                    xdd = y(year2, doy, 11) - crop_data.tbase(i_cult_rot)
                     If xdd < 0.0 Then xdd = 0.0
                     sum_tt = sum_tt + xdd
                     dcount = dcount + 1

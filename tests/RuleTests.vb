@@ -182,16 +182,21 @@ Public Class RuleTests
     <Fact>
     Sub SeasonPastNewYear_ReadsTheNewYearsWeather()
         Dim f As crop_data = Open({"Madrid_gen.csv"})
-        ' Three years alike by day of year, but the first half of the third is 8 degrees warmer.
-        WriteWeather("Madrid_gen.csv", Function(day) If(day.Year = 2002 And day.Month <= 6, 8, 0), Function(day) If(day.Day Mod 6 = 0, 5, 0))
+        ' Three years alike by day of year, but the third is 8 degrees warmer in its first half and 8
+        ' cooler in its second, so season 3's stages differ from season 2's.
+        WriteWeather("Madrid_gen.csv", Function(day) If(day.Year = 2002, If(day.Month <= 6, 8, -8), 0), Function(day) If(day.Day Mod 6 = 0, 5, 0))
         Array.Clear(analyze_weather.kc_doy, 0, analyze_weather.kc_doy.Length)
         Pattern(f, "Wheat")
         CalculateET(f, "Madrid_gen.csv")
-        Assert.True(analyze_weather.et0_seasonb(1, 2) > analyze_weather.et0_seasonb(1, 1))
-        ' Season 2's Kc from sowing on day 304: once at its peak it only falls, to the season's end.
-        Dim kc As List(Of Single) = (From d In Enumerable.Range(305, 365) Select analyze_weather.kc_doy(1, (d - 1) Mod 365 + 1)).TakeWhile(Function(k) k > 0).ToList()
+        ' Season 2 grows faster after the new year: a shorter season yields less on about the same ET0.
+        Assert.True(analyze_weather.yield_max(1, 2) < analyze_weather.yield_max(1, 1))
+        Assert.True(analyze_weather.et0_seasonb(1, 2) > 0.9 * analyze_weather.et0_seasonb(1, 1))
+        ' Season 2's Kc from sowing on day 304: once at its peak it only falls, to Kc end on the
+        ' season's last day. The longer season 1 leaves its Kc on the days after.
+        Dim kc As List(Of Single) = (From d In Enumerable.Range(305, 365) Select analyze_weather.kc_doy(1, (d - 1) Mod 365 + 1)).ToList()
         Dim peak As Integer = kc.IndexOf(kc.Max())
-        Assert.All(Enumerable.Range(peak + 1, kc.Count - peak - 1), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
+        Dim last As Integer = kc.FindIndex(peak, Function(k) k < f.kce(1) + 0.0001)
+        Assert.All(Enumerable.Range(peak + 1, last - peak), Sub(d) Assert.True(kc(d) <= kc(d - 1)))
     End Sub
 
     <Fact>
