@@ -378,7 +378,8 @@ Module analyze_weather
 
         Next year2
 
-        nyear = y_f - y_i + 1
+        ' The frost passes count seasons: one fewer than calendar years, as the last starts none.
+        nyear = y_f - y_i
         jul = 1
 
         Do
@@ -441,9 +442,9 @@ Module analyze_weather
             ii1 = rminh_med / nyear
             ' Sample spread of the yearly minima; with nyear = 1 the correction divides by 0.
             ii2 = Math.Sqrt(rminh_sd / nyear - ii1 ^ 2) * Math.Sqrt(nyear / (nyear - 1))
-            ' A mean and spread need at least two seasons with a qualifying day; otherwise the
-            ' classes are zeroed.
-            If rs2 > 1 Then
+            ' A mean and spread need at least two seasons with a qualifying day, and first and last
+            ' days that differ between seasons; otherwise the classes are zeroed.
+            If rs2 > 1 AndAlso rm2 / rs2 - (rmed / rs2) ^ 2 > 0 AndAlso rd2 / rd_n - (rsd / rd_n) ^ 2 > 0 Then
                 base_med = rmed / rs2
                 base_sd = Math.Sqrt(CSng((rm2 / rs2) - base_med ^ 2))
                 alt_med = rsd / rd_n
@@ -469,9 +470,9 @@ Module analyze_weather
                         ic = ic + 1
                         If ic <= ncourse Then
                             normal_01((xm + incr / 2 - medix) / sdx, ww)
-                            ' The class midpoint is offset by hi (235, or 55 south of the equator)
-                            ' and wrapped past 365 to give a calendar day.
-                            it2 = Int(xm + incr / 2 + hi)
+                            ' Season day 1 is calendar day hi (235, or 55 south of the equator), so
+                            ' the class midpoint plus hi - 1, wrapped past 365, is a calendar day.
+                            it2 = Int(xm + incr / 2 + hi - 1)
                             If it2 > 365 Then it2 = it2 - 365
                             freu(jide, ic) = it2
                             doy = it2
@@ -513,13 +514,15 @@ Module analyze_weather
                     For islc = 1 To 10
                         freu(jide, islc) = 0.0
                         frecuencia(jide, islc) = 0.0
+                        frec(jide, islc) = 0.0
+                        xt(jide, islc) = 0.0
                     Next islc
                 Next jide
             End If
 
             For islc = 1 To 10
-                xz(jul, 1, islc) = Str(frecuencia(1, islc))
-                xz(jul, 2, islc) = Str(frecuencia(2, islc))
+                xz(jul, 1, islc) = frecuencia(1, islc)
+                xz(jul, 2, islc) = frecuencia(2, islc)
                 ' Because of Str padding, labels read like " 5/ 3".
                 fecha(jul, 1, islc) = Str(frec(1, islc)) & "/" & Str(xt(1, islc))
                 fecha(jul, 2, islc) = Str(frec(2, islc)) & "/" & Str(xt(2, islc))
@@ -527,6 +530,7 @@ Module analyze_weather
 
             jul = jul + 1
         Loop While jul < 4
+        nyear = y_f - y_i + 1
 
         ' Moment fit to the yearly minima: 1.283 is pi/sqrt(6) and 0.577 is Euler's constant, so
         ' risk_sd acts as the scale and risk_med as the location.

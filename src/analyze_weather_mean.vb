@@ -366,7 +366,8 @@ Module analyze_weather_mean
             Next yrx
             tmin_mean = sum_tmin / ncm
             tmin_sd = Math.Sqrt(sum2_tmin / ncm - tmin_mean ^ 2) * Math.Sqrt(ncm / (ncm - 1))
-            If n_first > 1 Then
+            ' Classes need frost dates that differ between years; else they stay empty.
+            If n_first > 1 AndAlso sum2_first / n_first - (sum_first / n_first) ^ 2 > 0 AndAlso sum2_last / n_last - (sum_last / n_last) ^ 2 > 0 Then
                 mean_first = sum_first / n_first
                 ' The date SDs use the population variance, without the n / (n - 1) factor used
                 ' for ET0.
@@ -398,9 +399,9 @@ Module analyze_weather_mean
                             ' on 33.
                             normal_01((xc + x_step / 2 - mean_x) / sd_x, fdd)
                             ' doy_s still holds the hydrological start day from the loop above
-                            ' (235, or 55 south of the equator). Adding it turns the class day
-                            ' back into a calendar day.
-                            doy_c = Int(xc + x_step / 2 + doy_s)
+                            ' (235, or 55 south of the equator), which is hydrological day 1.
+                            ' Adding doy_s - 1 turns the class day back into a calendar day.
+                            doy_c = Int(xc + x_step / 2 + doy_s - 1)
                             If doy_c > 365 Then
                                 doy_c = doy_c - 365
                             End If
@@ -442,13 +443,15 @@ Module analyze_weather_mean
                 For side = 1 To 2
                     For ii = 1 To 10
                         doy_class(side, ii) = 0
+                        day_class(side, ii) = 0
+                        mon_class(side, ii) = 0
                         prob(side, ii) = 0
                     Next ii
                 Next side
             End If
             For ii = 1 To 10
-                xz(nqq, 1, ii) = Str(prob(1, ii))
-                xz(nqq, 2, ii) = Str(prob(2, ii))
+                xz(nqq, 1, ii) = prob(1, ii)
+                xz(nqq, 2, ii) = prob(2, ii)
                 ' Str puts a leading space before non-negative numbers, so dates come out as " 12/
                 ' 3".
                 fecha(nqq, 1, ii) = Str(day_class(1, ii)) & "/" & Str(mon_class(1, ii))

@@ -124,6 +124,17 @@ Module Driver
         File.WriteAllText(Path.Combine("weather", name), String.Join(vbLf, lines) & vbLf)
     End Sub
 
+    ''' <summary>Runs the action as on a machine of the named culture.</summary>
+    Sub InCulture(name As String, action As Action)
+        Dim machine As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = machine
+        End Try
+    End Sub
+
     Function Cell(grid As DataGridView, col As Integer, row As Integer) As Double
         Return Val(grid(col, row).Value)
     End Function

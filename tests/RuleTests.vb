@@ -283,6 +283,30 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub FrostClasses_OfTheFilesSeasons_EmptyWithoutSpread()
+        Dim f As crop_data = Open({"Madrid_gen.csv"})
+        ' Two seasons' first and last frosts on days that differ by season, on a machine whose
+        ' decimal sign is a comma: both analyses give the same classes, in percent.
+        WriteWeather("Madrid_gen.csv", Function(day) If(day.DayOfYear = 300 + 10 * (day.Year - 2000) Or day.DayOfYear = 330 + 20 * (day.Year - 2000), -25, 0), Function(day) 0)
+        Pattern(f, "Maize")
+        InCulture("es-ES", Sub() CalculateET(f, "Madrid_gen.csv"))
+        Dim classes = From jul In Enumerable.Range(1, 3) From side In {1, 2} From c In Enumerable.Range(1, 10) Select jul, side, c
+        Assert.All(classes, Sub(k)
+                                Assert.Equal(analyze_weather_mean.xz(k.jul, k.side, k.c), analyze_weather.xz(k.jul, k.side, k.c), 3)
+                                Assert.InRange(analyze_weather.xz(k.jul, k.side, k.c), 0, 100)
+                                Assert.Equal(analyze_weather_mean.fecha(k.jul, k.side, k.c), analyze_weather.fecha(k.jul, k.side, k.c))
+                            End Sub)
+        ' First frosts on season days 66 and 76: the first class, days 56 to 59, is centred on 18 October.
+        Assert.Equal(" 18/ 10", analyze_weather.fecha(1, 1, 1))
+        Assert.Equal(Enumerable.Range(1, 31).Select(Function(t) analyze_weather_mean.zrisk(t, 1)), Enumerable.Range(1, 31).Select(Function(t) analyze_weather.zrisk(t, 1)))
+        Assert.InRange(analyze_weather.xz(3, 1, 10), 99, 100)
+        ' Frost on the same day of every season leaves no spread to fit.
+        WriteWeather("Madrid_gen.csv", Function(day) If(day.DayOfYear = 340, -25, 0), Function(day) 0)
+        f.Button20.PerformClick()
+        Assert.All(classes, Sub(k) Assert.Equal({0F, 0F}, {analyze_weather_mean.xz(k.jul, k.side, k.c), analyze_weather.xz(k.jul, k.side, k.c)}))
+    End Sub
+
+    <Fact>
     Sub IrrigationOptimum_CountsTenBandsOfEveryCandidate()
         Dim f As crop_data = CropAtStation("Cotton", "Egypt", "Aswan", 3)
         ShowTab(f, 3)
