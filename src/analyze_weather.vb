@@ -140,9 +140,8 @@ Module analyze_weather
         n_rows = lines.Length - 1
 
         lista = lines(1)
-        ' Convert.ToDateTime follows the current culture, unlike the ParseExact formats used for
-        ' the last row and for every data row.
-        Dim date_test1 As Date = (Convert.ToDateTime(lista.Split(","c)(0)))
+        ' Read in the chosen format, as the last row and every data row are.
+        Dim date_test1 As Date = Date.ParseExact(lista.Split(","c)(0), If(crop_data.date_format_us_cb.Checked, "MM/dd/yyyy", "dd/MM/yyyy"), DateTimeFormatInfo.InvariantInfo)
         ' With a trailing line break the last split element is empty, so this row is the last data
         ' row and sets the final year.
         lista = lines(n_rows - 1)

@@ -80,7 +80,7 @@ Module analyze_weather_mean
         Lines = System.IO.File.ReadAllText(FILE_IN2).Split(New String() {Environment.NewLine}, StringSplitOptions.None)
         nl = Lines.Length - 1
         line = Lines(1)
-        d = Convert.ToDateTime(line.Split(","c)(0))
+        d = DateTime.ParseExact(line.Split(","c)(0), If(crop_data.date_format_us_cb.Checked, "MM/dd/yyyy", "dd/MM/yyyy"), DateTimeFormatInfo.InvariantInfo)
         line = Lines(nl - 1)
         Dim s13() As String = line.Split(","c)
 

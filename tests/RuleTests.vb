@@ -139,6 +139,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub WeatherFromMidJanuary_FirstDateReadInTheChosenFormat()
+        Dim f As crop_data = Open({"Madrid_gen.csv"})
+        WriteWeather("Madrid_gen.csv", Function(day) 0, Function(day) 0)
+        Dim file As String = Path.Combine("weather", "Madrid_gen.csv")
+        IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Where(Function(line, k) k = 0 Or k > 14))
+        Pattern(f, "Maize")
+        ' The file starts on 15/01/2000, on a machine that reads dates month first.
+        InCulture("en-US", Sub() CalculateET(f, "Madrid_gen.csv"))
+        Assert.Equal(3, analyze_weather.n_years)
+        Assert.True(Cell(f.output, 2, 0) > 0)
+    End Sub
+
+    <Fact>
     Sub CropCoefficientAndCover_RiseByEqualStepsFromInitialToMidSeason()
         For Each values As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy, analyze_weather_mean.fp, analyze_weather.fp}
             Array.Clear(values, 0, values.Length)
