@@ -313,11 +313,11 @@ Module analyze_weather
 
         For week = 1 To 52
             et0_med(week) = rx_med(week) / n_obs(week)
-            sd_et0(week) = ((rx_sd(week) / n_obs(week)) - (et0_med(week) ^ 2)) * Math.Sqrt(n_obs(week) / (n_obs(week) - 1))
+            sd_et0(week) = Math.Sqrt(Math.Max(0, (rx_sd(week) / n_obs(week)) - (et0_med(week) ^ 2))) * Math.Sqrt(n_obs(week) / (n_obs(week) - 1))
             rx_med(week) = 0.0
             rx_sd(week) = 0.0
             tem_med(week) = cam_ret(week) / n_obs_tm(week)
-            sd_tem(week) = ((cav_ret(week) / n_obs_tm(week)) - (tem_med(week) ^ 2)) * Math.Sqrt(n_obs_tm(week) / (n_obs_tm(week) - 1))
+            sd_tem(week) = Math.Sqrt(Math.Max(0, (cav_ret(week) / n_obs_tm(week)) - (tem_med(week) ^ 2))) * Math.Sqrt(n_obs_tm(week) / (n_obs_tm(week) - 1))
             rx_med(week) = 0.0
             rx_sd(week) = 0.0
             pre_week_m(week) = pre_week_m(week) / np(week)
@@ -595,8 +595,8 @@ Module analyze_weather
                             suma = suma + 1
                         End If
                         nwet = nwet + 1
-                        If doy > 365 Then doy = doy - 365
                     Next year
+                    If doy > 365 Then doy = doy - 365
                 Next zi
                 ' Share of day-year pairs with more than 2 mm of rain. Step 1 is replaced for each
                 ' season below.
@@ -792,6 +792,9 @@ Module analyze_weather
                 icount = 0
                 suma_rain(ii, year2) = 0.0
                 loose_acum = 0.0
+                For week = 0 To 53
+                    et_week(ii, week) = 0.0
+                Next week
 
                 For jj = 1 To 4   'estimating (ET,pre) each step
                     For ik As Single = 1 To y_par1(ii, year, jj)  'days of any step
@@ -853,6 +856,7 @@ Module analyze_weather
                 Next week_d
 
                 sum_pe = 0.0
+                sum_pe_usda = 0.0
                 ' Example: wdm = 75 gives about 0.995.
                 fswd = 0.53 + 0.0116 * wdm - 0.00008943 * wdm ^ 2.0 + 0.0000002321 * wdm ^ 3.0
                 If fswd > 1 Then fswd = 1

@@ -522,10 +522,10 @@ Module analyze_weather_mean
                             n_wet = n_wet + 1
                         End If
                         n_days = n_days + 1
-                        If dayn > 365 Then
-                            dayn = dayn - 365
-                        End If
                     Next yrx
+                    If dayn > 365 Then
+                        dayn = dayn - 365
+                    End If
                 Next jd
                 fw(j, ii) = n_wet / n_days
             Next ii

@@ -114,6 +114,11 @@ Public Class JobTests
             Assert.True(File.Exists(name), name)
         Next
         Assert.Equal(53, File.ReadAllLines("out_et0.csv").Length)
+        ' Both analyses give the weekly standard deviations of ET0 and temperature over the years.
+        Assert.All(Enumerable.Range(1, 52), Sub(w)
+                                               Assert.Equal(analyze_weather_mean.sd_et0(w), analyze_weather.sd_et0(w), 3)
+                                               Assert.Equal(analyze_weather_mean.sd_tem(w), analyze_weather.sd_tem(w), 3)
+                                           End Sub)
     End Sub
 
     <Fact>

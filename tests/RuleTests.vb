@@ -152,6 +152,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Sub YearsAlike_GiveSeasonsAlikeUsdaEffectiveRain()
+        Dim f As crop_data = Open({"Madrid_gen.csv"})
+        WriteWeather("Madrid_gen.csv", Function(day) 0, Function(day) If(day.Day Mod 6 = 0, 5, 0))
+        Pattern(f, "Maize")
+        CalculateET(f, "Madrid_gen.csv")
+        Assert.True(analyze_weather.pree_usda_seasonb(1, 1) > 0)
+        Assert.Equal(analyze_weather.pree_usda_seasonb(1, 1), analyze_weather.pree_usda_seasonb(1, 2), 1)
+    End Sub
+
+    <Fact>
     Sub CropCoefficientAndCover_RiseByEqualStepsFromInitialToMidSeason()
         For Each values As Single(,) In {analyze_weather_mean.kc_doy, analyze_weather.kc_doy, analyze_weather_mean.fp, analyze_weather.fp}
             Array.Clear(values, 0, values.Length)
