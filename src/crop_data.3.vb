@@ -14,6 +14,8 @@ Partial Public Class crop_data
     Private Sub Button18_Click(sender As Object, e As EventArgs) Handles Button18.Click
 #Enable Warning IDE1006 ' Estilos de nombres
         Dim cd As String
+        ' Nothing to generate until a station is picked; the list is also empty after a run.
+        If ListBox6.SelectedItem Is Nothing Then Exit Sub
         ' The station index m is 1-based. The search stops at the first name that matches after
         ' trimming both sides.
         selected_station = Trim(ListBox6.SelectedItem.ToString())
@@ -87,10 +89,8 @@ Partial Public Class crop_data
                 fs.Write(My.Resources.climasg_int, 0, My.Resources.climasg_int.Length)
             End If
         End Using
-        ' Process.Start returns without waiting for the generator. The copy below runs only after
-        ' the message box is closed, and File.Copy throws if the _gen.csv file does not exist by
-        ' then.
-        Process.Start(exePath)
+        ' The message box shows while the generator runs; the copy below waits for it to end.
+        Dim generator As Process = Process.Start(exePath)
 
         outfile_climagen = CurDir() + "\" + selected_station + "_gen.csv"
 
@@ -98,6 +98,7 @@ Partial Public Class crop_data
         ListBox6.Items.Clear()
 
         MsgBox(vs(178) + " " + outfile_climagen + " " + vs(179) + " WEATHER" + Environment.NewLine + Environment.NewLine + vs(198) + Environment.NewLine + vs(199))
+        generator.WaitForExit()
         outfile2 = CurDir() + "\weather\" + selected_station + "_gen.csv"
 
         ' Passing True overwrites an earlier series for the same station in the weather folder.

@@ -33,17 +33,14 @@ Module Driver
             .Invoke(grid, {New DataGridViewCellEventArgs(col, row)})
     End Sub
 
-    ''' <summary>
-    ''' Runs the action and answers each message box it opens with OK, once ready() holds;
-    ''' returns the texts of the boxes.
-    ''' </summary>
-    Function Answering(action As Action, Optional ready As Func(Of Boolean) = Nothing) As List(Of String)
+    ''' <summary>Runs the action and answers each message box it opens with OK; returns the texts of the boxes.</summary>
+    Function Answering(action As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick,
             Sub()
                 For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If box.GetType().Name.Contains("MessageBox") AndAlso (ready Is Nothing OrElse ready()) Then
+                    If box.GetType().Name.Contains("MessageBox") Then
                         texts.Add(box.Text & vbLf & String.Join(vbLf, From field In box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
                                                                       Where field.FieldType Is GetType(String)
                                                                       Select CStr(field.GetValue(box))))
@@ -60,23 +57,13 @@ Module Driver
         Return texts
     End Function
 
-    ''' <summary>Job 7: generates daily weather for a station and waits for the generator.</summary>
+    ''' <summary>Job 7: generates daily weather for a station, with OK pressed at once.</summary>
     Function GenerateWeather(f As crop_data, country As String, station As String, years As Integer) As String
         ShowTab(f, 1)
         f.ComboBox2.SelectedItem = country
         f.ListBox6.SelectedItem = station
         f.NumericUpDown8.Value = years
-        Dim gen As String = Path.Combine(CurDir(), station & "_gen.csv")
-        Dim lastYear As String = (1999 + years).ToString()
-        Answering(Sub() f.Button18.PerformClick(),
-                  Function()
-                      Try
-                          Dim text As String = File.ReadAllText(gen)
-                          Return text.EndsWith(vbLf) AndAlso text.Substring(text.Length - 60).Contains(lastYear & ",")
-                      Catch ex As IOException
-                          Return False
-                      End Try
-                  End Function)
+        Answering(Sub() f.Button18.PerformClick())
         Return station & "_gen.csv"
     End Function
 

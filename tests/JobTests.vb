@@ -73,13 +73,17 @@ Public Class JobTests
     <Fact>
     Sub GenerateWeather_WritesDailySeriesIntoWeatherFolder()
         Dim f As crop_data = Open()
-        GenerateWeather(f, "Spain", "Madrid", 2)
+        ' The window's 30 years, with OK pressed before the generator is done.
+        GenerateWeather(f, "Spain", "Madrid", 30)
         Assert.Equal({"input.dat", "weather"}, Directory.GetFileSystemEntries(".").Select(Function(p) Path.GetFileName(p)).OrderBy(Function(p) p))
-        Assert.Equal({"Madrid_mon.csv", " 2", " 3.5", " 0", " 1"}, File.ReadAllLines("input.dat"))
+        Assert.Equal({"Madrid_mon.csv", " 30", " 3.5", " 0", " 1"}, File.ReadAllLines("input.dat"))
         Dim days As String() = File.ReadAllLines(Path.Combine("weather", "Madrid_gen.csv"))
-        Assert.Equal(1 + 366 + 365, days.Length)
-        Assert.StartsWith("31/12/2001,", days.Last())
+        Assert.Equal(1 + (New Date(2030, 1, 1) - New Date(2000, 1, 1)).Days, days.Length)
+        Assert.StartsWith("31/12/2029,", days.Last())
         Assert.Equal({"Madrid_gen.csv"}, f.ListBox7.Items.Cast(Of String))
+        ' The station list is empty after a run: a second click, before a station is picked, does nothing.
+        f.Button18.PerformClick()
+        Assert.Equal({"input.dat", "weather"}, Directory.GetFileSystemEntries(".").Select(Function(p) Path.GetFileName(p)).OrderBy(Function(p) p))
     End Sub
 
     <Fact>
