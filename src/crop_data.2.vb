@@ -444,14 +444,15 @@ Partial Public Class crop_data
         system_ini = "100"
 
 
-        ' Only row 0 of Crop_info is read. All reads must come before Rows.Clear below.
+        ' Only row 0 of Crop_info is read, with the figures of its crop (pattern slot 1). All reads
+        ' must come before Rows.RemoveAt below.
         gcin = Crop_info(9, 0).Value.ToString()
-        gceni = gc_ref(n_selected)
+        gceni = gc_ref(n_crop_rot(1))
         ' Only the part of Kc above 0.2 is scaled by entered ground cover over reference ground
         ' cover, so 0.2 stays the floor and gcin equal to gc_ref leaves Kc unchanged. Example:
         ' kc_mid 1.15, gc_ref 80, gcin 60 gives 0.95 × 0.75 + 0.2 = 0.91.
-        gc = (kc_mid(n_selected) - 0.2) * gcin / gceni + 0.2
-        gce = (kc_end(n_selected) - 0.2) * gcin / gceni + 0.2
+        gc = (kc_mid(n_crop_rot(1)) - 0.2) * gcin / gceni + 0.2
+        gce = (kc_end(n_crop_rot(1)) - 0.2) * gcin / gceni + 0.2
 
         a_val = Crop_info(2, 0).Value.ToString()
         b_val = Crop_info(3, 0).Value.ToString()
@@ -461,13 +462,14 @@ Partial Public Class crop_data
         doy = Crop_info(1, 0).Value.ToString()
 
 
-        ' Every row is dropped, not only the first. Afterwards the grid holds one row, with the
-        ' adjusted Kc values in columns 7 and 8 and the entered ground cover in column 9.
-        Crop_info.Rows.Clear()
+        ' Row 0 is replaced by one with the adjusted Kc values in columns 7 and 8 and the entered
+        ' ground cover in column 9; the other rows stay.
+        Crop_info.Rows.RemoveAt(0)
         Crop_info.Refresh()
 
-        ' Str puts a leading space before non-negative numbers, and the cells then hold text.
-        Crop_info.Rows.Add(ComboBox1.SelectedItem, Str(doy), Str(a_val), Str(b_val), Str(c_val), Str(d), Str(total), Str(Math.Round(gc, 2)), Str(Math.Round(gce, 2)), Str(gcin), system_ini)
+        ' The cells hold numbers, as in the rows the cycle grid adds, so Button2 reads them back in
+        ' any culture.
+        Crop_info.Rows.Insert(0, name_crop_c(1), doy, a_val, b_val, c_val, d, total, Math.Round(gc, 2), Math.Round(gce, 2), gcin, system_ini)
 
 
     End Sub

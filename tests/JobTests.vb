@@ -38,15 +38,22 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub CorrectByGroundCover_RescalesKc()
+    Sub CorrectByGroundCover_RescalesKcOfRowZero()
         Dim f As crop_data = Open()
-        f.ComboBox1.SelectedItem = "Maize"
-        ClickCell(f.cycle_dgv, 10, 0)
+        For Each crop As String In {"Maize", "Wheat"}
+            f.ComboBox1.SelectedItem = crop
+            ClickCell(f.cycle_dgv, 10, 0)
+        Next
         f.Crop_info(9, 0).Value = 45
-        f.Button16.PerformClick()
-        ' Half the reference cover halves the part of Kc above 0.2.
-        Assert.Equal(0.7, Cell(f.Crop_info, 7, 0), 2)
-        Assert.Equal(0.28, Cell(f.Crop_info, 8, 0), 2)
+        ' With wheat picked last, on a machine whose decimal sign is a comma, then Proceed.
+        InCulture("es-ES", Sub()
+                               f.Button16.PerformClick()
+                               f.Button2.PerformClick()
+                           End Sub)
+        ' Half the reference cover halves the part of maize's Kc above 0.2; wheat's row stays.
+        Assert.Equal({"Maize", "Wheat"}, {f.Crop_info(0, 0).Value, f.Crop_info(0, 1).Value})
+        Assert.Equal({0.7, 1.15, 0.28, 0.3}, {f.kcm(1), f.kcm(2), f.kce(1), f.kce(2)}.Select(Function(kc) Math.Round(kc, 2)))
+        Assert.Equal({90, 304}, {f.start_doy(1), f.start_doy(2)})
         Assert.Equal(45.0, Cell(f.Crop_info, 9, 0))
     End Sub
 
