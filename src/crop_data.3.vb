@@ -157,7 +157,7 @@ Partial Public Class crop_data
             Crop_info.Rows.Add(ComboBox1.SelectedItem, doy, r1, r2, r3, r4, kyield, kc_mid(n_selected), kc_end(n_selected), gc_ref(n_selected), se)
         Else
             ncr = ncr + 1
-            Crop_info.Rows.Add(ComboBox1.SelectedItem, co, co, co, co, co, co, co, co, se)
+            Crop_info.Rows.Add(ComboBox1.SelectedItem, co, co, co, co, co, co, co, co, co, se)
         End If
 
         rue_pot(ncr) = rue_max(n_selected)
@@ -398,7 +398,7 @@ Partial Public Class crop_data
             kcm(i) = Crop_info(7, i - 1).Value.ToString
             kce(i) = Crop_info(8, i - 1).Value.ToString
 
-            price_harvest(i) = Crop_info(9, i - 1).Value.ToString
+            price_harvest(i) = Crop_info(10, i - 1).Value.ToString
 
         Next
         ' results.txt is overwritten on every run, and only the header is written here.

@@ -678,6 +678,8 @@ Partial Public Class crop_data
                         ' Without irrigation, soil salinity is taken as the initial EC.
                         ec_soil_crop(i, ic) = ece_iw
                         lr_crop(i, ic) = 0
+                        suma_n = suma_n + water_required_0(i) / n_rotation
+                        sumap_n = sumap_n + profit_crop(i, ic) / n_rotation
 
                     End If
                     ' Str puts a leading space before non-negative numbers and always uses '.' as
