@@ -662,10 +662,6 @@ Partial Public Class crop_data
                                 wr_best_n = WRn
                             End If
                         Next
-                        ' Averages water_required_0 filled by calculate, not this year's wr.
-                        ' calculate must run first for wr_rot to hold values.
-                        suma_n = suma_n + water_required_0(i) / n_rotation
-                        sumap_n = sumap_n + profit_max / n_rotation
                         wr(i, ic) = wr_best_n
                         profit_crop(i, ic) = profit_max
                         yield_crop(i, ic) = yield_max_n
@@ -678,10 +674,12 @@ Partial Public Class crop_data
                         ' Without irrigation, soil salinity is taken as the initial EC.
                         ec_soil_crop(i, ic) = ece_iw
                         lr_crop(i, ic) = 0
-                        suma_n = suma_n + water_required_0(i) / n_rotation
-                        sumap_n = sumap_n + profit_crop(i, ic) / n_rotation
 
                     End If
+                    ' Averages water_required_0 filled by calculate, not this year's wr.
+                    ' calculate must run first for wr_rot to hold values.
+                    suma_n = suma_n + water_required_0(i) / n_rotation
+                    sumap_n = sumap_n + profit_crop(i, ic) / n_rotation
                     ' Str puts a leading space before non-negative numbers and always uses '.' as
                     ' the decimal point. Net irrigation is the requirement 10*cwr; gross is the
                     ' chosen depth.
