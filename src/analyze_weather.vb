@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
 Imports System.Globalization
 Imports System.IO
 
@@ -161,8 +160,8 @@ Module analyze_weather
 
         ' These must be set before the file loop, because ET0_PM_FAO reads latitude through
         ' RS_EXTRA and altitude for pressure.
-        latitude_deg = CDbl(crop_data.lati_nad.Value.ToString)
-        altitude = CDbl(crop_data.alti_nad.Value.ToString)
+        latitude_deg = crop_data.lati_nad.Value
+        altitude = crop_data.alti_nad.Value
 
         Using str As New StreamReader(filename)
             lista = str.ReadLine

@@ -59,8 +59,6 @@ Module analyze_weather_mean
         Dim n_wet As Single, sum_et As Single, sum_ipar As Single, rue As Single, hi As Single, sum_et0s As Single
         Dim Lines() As String, d As DateTime, d1 As DateTime, day_sel As DateTime
 
-        CurDir()
-
         FILE_IN2 = crop_data.weather_file
         Ue = crop_data.ue_soil
         ce = 3.5
@@ -97,8 +95,8 @@ Module analyze_weather_mean
         year22 = yr_last
         analyze_weather.n_years = year22 - year11 + 1
 
-        latitude_deg = CDbl(crop_data.lati_nad.Value.ToString)
-        altitude = CDbl(crop_data.alti_nad.Value.ToString)
+        latitude_deg = crop_data.lati_nad.Value
+        altitude = crop_data.alti_nad.Value
 
         Using sr As New IO.StreamReader(FILE_IN2)
             line = sr.ReadLine()

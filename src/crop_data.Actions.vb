@@ -219,20 +219,16 @@ Partial Public Class crop_data
         Dim b_val As Integer
         Dim c_val As Integer
         Dim a As Integer
-        Dim b As Integer
-        Dim c As Integer
         Dim total As Single
         Dim d As Integer
-        Dim dia_ini As Integer
         Dim system_ini As String
-        Dim rep As String
 
         system_ini = "100"
 
         If npob = 0 Then npob = 1
 
         Dim row As Integer = cycle_dgv.CurrentRow.Index
-        a = CInt(row.ToString())
+        a = row
 
         a_val = cycle_dgv(5, a).Value.ToString()
         b_val = cycle_dgv(6, a).Value.ToString()
@@ -361,19 +357,14 @@ Partial Public Class crop_data
     End Sub
 
     Private Sub combobox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
-        Dim xyz As String
         Dim qu As Integer
-        Dim mju As Integer
-        Dim nx As Integer
 
         ListBox6.Items.Clear()
 
-        xyz = ComboBox2.SelectedItem.ToString()
         ' Country arrays start at 1, so the 0-based list index is shifted by one.
         n_ss = ComboBox2.SelectedIndex + 1
 
-        nx = stations_per_country(n_ss)
-        For qu = 1 To nx
+        For qu = 1 To stations_per_country(n_ss)
             ListBox6.Items.Add(name_sta(n_ss, qu))
         Next qu
     End Sub
@@ -428,8 +419,6 @@ Partial Public Class crop_data
     End Sub
 
     Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
-        Dim sum As Single
-        Dim mult As Single
         Dim system_ini As String
         Dim a_val As Integer
         Dim b_val As Integer
@@ -495,86 +484,11 @@ Partial Public Class crop_data
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
-        Dim use_factor(200) As Integer
-        Dim nirri As Integer
-        Dim t_irrig(8) As Integer
-        Dim cnc(30, 30) As Integer
-        Dim irrig_option(8) As Integer
-        Dim irrig_coeff(6) As Single
-        Dim n_irri(8, 4) As Single
-        Dim rateo(8) As Single
-        Dim prec_f(8, 4) As String
-        Dim prod_c(7) As String
-        Dim prec_c(3) As String
         Dim data_i As DateTime
-        Dim mensaje As String
-        Dim costo_energia As Single
-        Dim suma_e_applied As Single
         Dim e_price_crop() As Single = New Single(20) {}
         Dim water_required_c() As Single = New Single(20) {}
-        Dim water_required_f() As Single = New Single(20) {}
-        Dim yield_f() As Single = New Single(20) {}
-        Dim ec_soil_f() As Single = New Single(20) {}
-        Dim profit_f() As Single = New Single(20) {}
-        Dim e_irrigation_number As Single
-        Dim gross_p As Single
-        Dim suma_gp As Single
-        Dim e_irrigation_number_c As Single
-        Dim e_price_crop_fc As Single
-        Dim e_irrigation_number_c_total As Single
-        Dim dummy_text As String
-        Dim metros As String
         Dim dummy_text_eddc As String
         Dim i As Integer
-        Dim rendimiento As Single
-        Dim tt_05_st As String
-        Dim i_s_ini As String
-        Dim j_seas As Single
-        Dim j_cre As Single
-        Dim eddc_02 As String
-        Dim j_gflux_check As Single
-        Dim h_pump As Single
-        Dim num_checks As Single
-        Dim wp_econ_check As Single
-        Dim wp_check As Single
-        Dim dummy_text_p As String
-        Dim dummy_text_eddc_p As String
-        Dim qq_check As Single
-        Dim gporzr As Single
-        Dim wp_check_9 As Single
-        Dim wp_econ_check_9 As Single
-        Dim metros_ev As String
-        Dim wcfcu As Single
-        Dim x_1_1 As String
-        Dim x_m_ev_y As Single
-        Dim h_totalizer As Single
-        Dim emitter_number As Single
-        Dim nozzle_number As Single
-        Dim x_m_ev As Single
-
-        Dim q As Single
-        Dim profit_t As Single
-        Dim f_water_cost As Single
-        Dim suma_0_ra3 As Single
-        Dim pre_cum_0 As Single
-
-        Dim dum_factor As Single
-
-        Dim ppd As Single
-        Dim cwr_m As Single
-
-        Dim gross_p_b As Single
-        Dim i_total_m As Single
-        Dim i_applied_m As Single
-        Dim b_factor As Single
-        Dim irrig_1 As Single
-        Dim IL_r(20) As Single
-        Dim s_irrig_index(20) As Single
-        Dim irrigation_function_0(20) As Single
-        Dim irrigation_function(20) As Single
-        Dim i_seasonal(20) As Single
-
-        Dim water_required_a As String
 
         Dim j As Integer
 
@@ -582,9 +496,9 @@ Partial Public Class crop_data
         Dim title_ensa As String
 
         title_ensa = vs(172)
-        h_lift = pump_depth_nad.Value.ToString()
+        h_lift = pump_depth_nad.Value
         ' Pump efficiency is entered as a percentage.
-        eff_pump = Eff_pump_nad.Value.ToString() / 100
+        eff_pump = Eff_pump_nad.Value / 100
         If motor_clb.SelectedIndex = 0 Then
             eff_motor = eff_motor_electric
         Else
@@ -633,9 +547,6 @@ Partial Public Class crop_data
         calculate()
         calculate_year()
 
-
-        Dim kpzr_i As String
-
         For j = 1 To n_rotation
             water_required_c(j) = water_required_0(j)
 
@@ -654,11 +565,8 @@ Partial Public Class crop_data
         Next j
 
 
-        Dim wr_m As Single
-        Dim sumap_0_i As Single
         Dim wp_i As String
         Dim wp_econ_i As String
-        Dim crop_cwr_0 As String
         Dim ppdi As String
         Dim yi As Single
         Dim data_out(11) As String

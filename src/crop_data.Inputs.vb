@@ -1,8 +1,4 @@
 Imports System.IO
-Imports System.Security.Cryptography.X509Certificates
-Imports Microsoft.VisualBasic.ApplicationServices
-Imports System.Runtime.InteropServices
-Imports Microsoft.VisualBasic.Logging
 
 Partial Public Class crop_data
     Inherits System.Windows.Forms.Form
@@ -55,7 +51,7 @@ Partial Public Class crop_data
 
             cd = selected_station + "_mon.csv"
             w.WriteLine(cd)
-            number_years = NumericUpDown8.Value.ToString 'Analysis period
+            number_years = NumericUpDown8.Value 'Analysis period
             cd = Str(number_years)
             w.WriteLine(cd)
             cd = Str(sd_f(m))
@@ -63,13 +59,12 @@ Partial Public Class crop_data
             w.WriteLine(Str(CDbl(inc_temp_nad.Value.ToString))) 'Climate change temperature delta
             ' A percentage change becomes a multiplier. For example, 10 gives 1.1, -20 gives 0.8
             ' and 0 gives 1.
-            non_template_rainfall = (1 + (inc_rain_nad.Value.ToString / 100)) 'Climate change rainfall delta
+            non_template_rainfall = (1 + (inc_rain_nad.Value / 100)) 'Climate change rainfall delta
             w.WriteLine(Str(non_template_rainfall))
 
         End Using 'No folder is indicated... w is closed automatically
 
 
-        Dim startInfo As New ProcessStartInfo
         Dim exeName As String
         ' The checkbox picks which generator build is extracted and run.
         If date_format_us_cb.Checked = True Then
@@ -333,10 +328,6 @@ Partial Public Class crop_data
         kyield = "150"
 
 
-        Dim m As Integer
-        Dim crop_type As Integer
-
-        m = crops_per_type(crop_type)
         Dim s1, s2 As Integer
         If ComboBox1.SelectedIndex <> -1 Then ' If the user picks a new crop in Layout
             ListBox2.Items.Add(ComboBox1.SelectedItem) ' Update selected crop part of Layout
@@ -380,7 +371,7 @@ Partial Public Class crop_data
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim fecha As String
-        Dim n, nn As String
+        Dim n As String
 
 
         n_rotation = Crop_info.RowCount
@@ -394,7 +385,6 @@ Partial Public Class crop_data
             zt(2, i) = Crop_info(3, i - 1).Value.ToString
             zt(3, i) = Crop_info(4, i - 1).Value.ToString
             zt(4, i) = Crop_info(5, i - 1).Value.ToString
-            nn = Crop_info(7, i - 1).Value.ToString
             kcm(i) = Crop_info(7, i - 1).Value.ToString
             kce(i) = Crop_info(8, i - 1).Value.ToString
 

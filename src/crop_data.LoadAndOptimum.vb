@@ -6,7 +6,6 @@ Partial Public Class crop_data
     Private Sub control_fa_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If Not System.IO.Directory.Exists(CurDir() + "\weather") Then
-            Dim directory As System.IO.DirectoryInfo =
             System.IO.Directory.CreateDirectory(CurDir() + "\weather")
         End If
 
@@ -22,7 +21,7 @@ Partial Public Class crop_data
         Next j
 
         For j = 0 To 3
-            irrigation_method(j) = vs(2 * 70 + j)
+            irrigation_method(j) = vs(140 + j)
         Next j
 
         Dim lines() As String, line() As String, lines2() As String
@@ -354,12 +353,12 @@ Partial Public Class crop_data
         Dim k_s As Single, lr As Single
         Dim suma As Single, sumap As Single
         Dim wp_max As Single
-        Dim ecw As Single = ecw_nad.Value.ToString
-        Dim seepage_n As Single, wp_n As Single, wp_gypsum_n As Single
-        Dim ece_iw As Single = ec_i_nad.Value.ToString
-        Dim UC As Single = UC_nad.Value.ToString
-        Dim app_loss As Single = app_loss_nad.Value.ToString
-        Dim ads As Single = ad_nad.Value.ToString
+        Dim ecw As Single = ecw_nad.Value
+        Dim seepage_n As Single
+        Dim ece_iw As Single = ec_i_nad.Value
+        Dim UC As Single = UC_nad.Value
+        Dim app_loss As Single = app_loss_nad.Value
+        Dim ads As Single = ad_nad.Value
         Dim c0_n As Single, c1_n As Single
         Dim rp_adjusted_n As Single
         Dim leaching_fraction As Single, lf_n As Single
@@ -421,8 +420,6 @@ Partial Public Class crop_data
 
                         End If
 
-                        wp_n = ece_iw * Exp(-seepage_n / (wp_max * 0.15)) + 0.5 * ecw * (1 - Exp(-seepage_n / (wp_max * 0.15)))
-                        wp_gypsum_n = (ad_wr / 10) * ecw * 2 / 1000
                         ecs_n = (ece_iw + rp_adjusted_n * ecw) / (1 + seepage_n)
 
                         lf_n = (ad_wr - 10 * cwr(i)) / ad_wr
@@ -522,12 +519,12 @@ Partial Public Class crop_data
         Dim k_s As Single, lr As Single
         Dim suma As Single, sumap As Single
         Dim wp_max As Single
-        Dim ecw As Single = ecw_nad.Value.ToString
-        Dim seepage_n As Single, wp_n As Single, wp_gypsum_n As Single
-        Dim ece_iw As Single = ec_i_nad.Value.ToString
-        Dim UC As Single = UC_nad.Value.ToString
-        Dim app_loss As Single = app_loss_nad.Value.ToString
-        Dim ads As Single = ad_nad.Value.ToString
+        Dim ecw As Single = ecw_nad.Value
+        Dim seepage_n As Single
+        Dim ece_iw As Single = ec_i_nad.Value
+        Dim UC As Single = UC_nad.Value
+        Dim app_loss As Single = app_loss_nad.Value
+        Dim ads As Single = ad_nad.Value
         Dim c0_n As Single, c1_n As Single
         Dim rp_adjusted_n As Single
         Dim leaching_fraction As Single, lf_n As Single
@@ -599,8 +596,6 @@ Partial Public Class crop_data
 
                                 End If
 
-                                wp_n = ece_iw * Exp(-seepage_n / (wp_max * 0.15)) + 0.5 * ecw * (1 - Exp(-seepage_n / (wp_max * 0.15)))
-                                wp_gypsum_n = (ad_wr / 10) * ecw * 2 / 1000
                                 ecs_n = (ece_iw + rp_adjusted_n * ecw) / (1 + seepage_n)
 
                                 lf_n = (ad_wr - 10 * cwr(i)) / ad_wr
