@@ -485,17 +485,17 @@ Partial Public Class crop_data
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         Dim data_i As DateTime
-        Dim e_price_crop() As Single = New Single(20) {}
+        Dim energy_crop() As Single = New Single(20) {}
         Dim water_required_c() As Single = New Single(20) {}
-        Dim dummy_text_eddc As String
+        Dim dummy_text As String
         Dim i As Integer
 
         Dim j As Integer
 
         Dim iindex As Integer
-        Dim title_ensa As String
+        Dim title_average As String
 
-        title_ensa = vs(172)
+        title_average = vs(172)
         h_lift = pump_depth_nad.Value
         ' Pump efficiency is entered as a percentage.
         eff_pump = Eff_pump_nad.Value / 100
@@ -557,7 +557,7 @@ Partial Public Class crop_data
             ' term and the desalination term are then added. Example: 5000 m3, electric motor 0.7,
             ' pump 75 %, lift 50 m, drip 17.5 m gives 0.00981 × 5000 / 0.525 × 71 ≈ 6634, plus
             ' 6000 fixed.
-            e_price_crop(j) = 0.00981 * water_required_c(j) / (eff_motor * eff_pump) * (h_lift + 1.2 * h_op) + e_ind_fix + E_ind_var_irrig
+            energy_crop(j) = 0.00981 * water_required_c(j) / (eff_motor * eff_pump) * (h_lift + 1.2 * h_op) + e_ind_fix + E_ind_var_irrig
             ' Same pumping and desalination energy but without e_ind_fix; this is the part charged
             ' in wp_econ. The array is Integer, so the value is rounded to a whole number on
             ' assignment.
@@ -571,7 +571,7 @@ Partial Public Class crop_data
         Dim yi As Single
         Dim data_out(11) As String
         Dim data_sum(10) As String
-        Dim profit_sqr As Single = 0
+        Dim suma_energy As Single = 0
         Dim msg_a As String
 
         ' results.txt in the current directory is overwritten on each run. Button19 reads the same
@@ -656,7 +656,7 @@ Partial Public Class crop_data
                 data_out(8) = Math.Round(ec_soil_0(qq_a), 2)
                 ' lr_0 is a fraction, shown here as a percentage.
                 data_out(9) = Math.Round(100 * lr_0(qq_a))
-                data_out(10) = Math.Round(e_price_crop(qq_a))
+                data_out(10) = Math.Round(energy_crop(qq_a))
                 data_out(11) = wp_i
 
 
@@ -675,7 +675,7 @@ Partial Public Class crop_data
                 writer_5.WriteLine(vs(167) & "   " & Str(Math.Round(profit_0(qq_a))))
                 writer_5.WriteLine(vs(168) & "   " & Str(Math.Round(ec_soil_0(qq_a), 2)))
                 writer_5.WriteLine(vs(169) & "   " & Str(Math.Round(100 * lr_0(qq_a))))
-                writer_5.WriteLine(vs(170) & "   " & Str(Math.Round(e_price_crop(qq_a))))
+                writer_5.WriteLine(vs(170) & "   " & Str(Math.Round(energy_crop(qq_a))))
                 writer_5.WriteLine(vs(171) & "   " & wp_i)
 
 
@@ -685,25 +685,25 @@ Partial Public Class crop_data
                 ' Both sums divide each term by n_rotation, so they end as means. With no crops
                 ' the loop does not run and both stay 0.
                 suma_cwr = suma_cwr + analyze_weather_mean.cwr_season(qq_a, 0) / n_rotation
-                profit_sqr = profit_sqr + e_price_crop(qq_a) / n_rotation
+                suma_energy = suma_energy + energy_crop(qq_a) / n_rotation
             Next qq_a
-            dummy_text_eddc = ""
-            data_sum(0) = title_ensa
+            dummy_text = ""
+            data_sum(0) = title_average
             data_sum(1) = Math.Round(suma_cwr * 10)
             data_sum(2) = Math.Round(suma_0)
-            data_sum(3) = dummy_text_eddc
-            data_sum(4) = dummy_text_eddc
-            data_sum(5) = dummy_text_eddc
-            data_sum(6) = dummy_text_eddc
+            data_sum(3) = dummy_text
+            data_sum(4) = dummy_text
+            data_sum(5) = dummy_text
+            data_sum(6) = dummy_text
             data_sum(7) = Math.Round(sumap_0)
-            data_sum(8) = dummy_text_eddc
-            data_sum(9) = dummy_text_eddc
+            data_sum(8) = dummy_text
+            data_sum(9) = dummy_text
             ' The summary row has 11 cells, so the water-productivity column stays empty. Column
-            ' 10 holds the mean of e_price_crop, matching the energy column above it.
-            data_sum(10) = Math.Round(profit_sqr)
+            ' 10 holds the mean of energy_crop, matching the energy column above it.
+            data_sum(10) = Math.Round(suma_energy)
             result_dgv.Rows.Add(data_sum)
             ' Writing data to print
-            writer_5.WriteLine(title_ensa)
+            writer_5.WriteLine(title_average)
             writer_5.WriteLine("")
             writer_5.WriteLine(vs(162) & "   " & Str(Math.Round(suma_0)))
             writer_5.WriteLine(vs(167) & "   " & Str(Math.Round(sumap_0)))

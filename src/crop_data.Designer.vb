@@ -62,14 +62,14 @@ Partial Class crop_data
         Me.ListBox2 = New System.Windows.Forms.ListBox()
         Me.Crop_info = New System.Windows.Forms.DataGridView()
         Me.Crop_in_rot = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Yield_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.GE_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.prot_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.fat_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.ash_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.start_doy_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.phase_a_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.phase_b_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.phase_c_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.phase_d_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.fres_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.seed_dgv = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.kc_mid_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.kc_end_ci = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column14 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Button2 = New System.Windows.Forms.Button()
@@ -144,19 +144,19 @@ Partial Class crop_data
         Me.Eff_pump_nad = New System.Windows.Forms.NumericUpDown()
         Me.motor_clb = New System.Windows.Forms.CheckedListBox()
         Me.desal_clb = New System.Windows.Forms.CheckedListBox()
-        Me.depth_nad = New System.Windows.Forms.Label()
+        Me.pump_depth_label = New System.Windows.Forms.Label()
         Me.pump_depth_nad = New System.Windows.Forms.NumericUpDown()
         Me.Button8 = New System.Windows.Forms.Button()
         Me.result_dgv = New System.Windows.Forms.DataGridView()
         Me.Cropx = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column8 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Fertilizer0 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.irrig_applied_res = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column11 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column10 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Rate_fertilizer0 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.yield_res = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column12 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Fertilizer1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Rate_fertilizer1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.profit_res = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.ec_soil_res = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DataGridViewTextBoxColumn13 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column7 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Column9 = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -468,7 +468,7 @@ Partial Class crop_data
         Me.Crop_info.AllowUserToResizeRows = False
         Me.Crop_info.BackgroundColor = System.Drawing.SystemColors.ButtonFace
         Me.Crop_info.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.Crop_info.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Crop_in_rot, Me.Yield_ci, Me.GE_ci, Me.prot_ci, Me.fat_ci, Me.ash_ci, Me.Column1, Me.fres_ci, Me.seed_dgv, Me.Column14, Me.Column4})
+        Me.Crop_info.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Crop_in_rot, Me.start_doy_ci, Me.phase_a_ci, Me.phase_b_ci, Me.phase_c_ci, Me.phase_d_ci, Me.Column1, Me.kc_mid_ci, Me.kc_end_ci, Me.Column14, Me.Column4})
         Me.Crop_info.Location = New System.Drawing.Point(238, 370)
         Me.Crop_info.Name = "Crop_info"
         Me.Crop_info.RowHeadersVisible = False
@@ -487,50 +487,50 @@ Partial Class crop_data
         Me.Crop_in_rot.Name = "Crop_in_rot"
         Me.Crop_in_rot.Width = 170
         '
-        'Yield_ci
+        'start_doy_ci
         '
         DataGridViewCellStyle12.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
         DataGridViewCellStyle12.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Yield_ci.DefaultCellStyle = DataGridViewCellStyle12
-        Me.Yield_ci.HeaderText = "Start (DOY)"
-        Me.Yield_ci.MinimumWidth = 6
-        Me.Yield_ci.Name = "Yield_ci"
-        Me.Yield_ci.ToolTipText = "Input your values"
-        Me.Yield_ci.Width = 50
+        Me.start_doy_ci.DefaultCellStyle = DataGridViewCellStyle12
+        Me.start_doy_ci.HeaderText = "Start (DOY)"
+        Me.start_doy_ci.MinimumWidth = 6
+        Me.start_doy_ci.Name = "start_doy_ci"
+        Me.start_doy_ci.ToolTipText = "Input your values"
+        Me.start_doy_ci.Width = 50
         '
-        'GE_ci
+        'phase_a_ci
         '
         DataGridViewCellStyle13.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.GE_ci.DefaultCellStyle = DataGridViewCellStyle13
-        Me.GE_ci.HeaderText = "Phase A days"
-        Me.GE_ci.MinimumWidth = 6
-        Me.GE_ci.Name = "GE_ci"
-        Me.GE_ci.ToolTipText = "Typical values are shown"
-        Me.GE_ci.Width = 50
+        Me.phase_a_ci.DefaultCellStyle = DataGridViewCellStyle13
+        Me.phase_a_ci.HeaderText = "Phase A days"
+        Me.phase_a_ci.MinimumWidth = 6
+        Me.phase_a_ci.Name = "phase_a_ci"
+        Me.phase_a_ci.ToolTipText = "Typical values are shown"
+        Me.phase_a_ci.Width = 50
         '
-        'prot_ci
+        'phase_b_ci
         '
-        Me.prot_ci.HeaderText = "Phase B days"
-        Me.prot_ci.MinimumWidth = 6
-        Me.prot_ci.Name = "prot_ci"
-        Me.prot_ci.ToolTipText = "Typical values are shown"
-        Me.prot_ci.Width = 50
+        Me.phase_b_ci.HeaderText = "Phase B days"
+        Me.phase_b_ci.MinimumWidth = 6
+        Me.phase_b_ci.Name = "phase_b_ci"
+        Me.phase_b_ci.ToolTipText = "Typical values are shown"
+        Me.phase_b_ci.Width = 50
         '
-        'fat_ci
+        'phase_c_ci
         '
-        Me.fat_ci.HeaderText = "Phase C days"
-        Me.fat_ci.MinimumWidth = 6
-        Me.fat_ci.Name = "fat_ci"
-        Me.fat_ci.ToolTipText = "Typical values are shown"
-        Me.fat_ci.Width = 50
+        Me.phase_c_ci.HeaderText = "Phase C days"
+        Me.phase_c_ci.MinimumWidth = 6
+        Me.phase_c_ci.Name = "phase_c_ci"
+        Me.phase_c_ci.ToolTipText = "Typical values are shown"
+        Me.phase_c_ci.Width = 50
         '
-        'ash_ci
+        'phase_d_ci
         '
-        Me.ash_ci.HeaderText = "Phase D days"
-        Me.ash_ci.MinimumWidth = 6
-        Me.ash_ci.Name = "ash_ci"
-        Me.ash_ci.ToolTipText = "Typical values are shown"
-        Me.ash_ci.Width = 50
+        Me.phase_d_ci.HeaderText = "Phase D days"
+        Me.phase_d_ci.MinimumWidth = 6
+        Me.phase_d_ci.Name = "phase_d_ci"
+        Me.phase_d_ci.ToolTipText = "Typical values are shown"
+        Me.phase_d_ci.Width = 50
         '
         'Column1
         '
@@ -539,26 +539,26 @@ Partial Class crop_data
         Me.Column1.Name = "Column1"
         Me.Column1.Width = 50
         '
-        'fres_ci
+        'kc_mid_ci
         '
         DataGridViewCellStyle14.Format = "N2"
         DataGridViewCellStyle14.NullValue = Nothing
-        Me.fres_ci.DefaultCellStyle = DataGridViewCellStyle14
-        Me.fres_ci.HeaderText = "Kc mid"
-        Me.fres_ci.MinimumWidth = 6
-        Me.fres_ci.Name = "fres_ci"
-        Me.fres_ci.Width = 50
+        Me.kc_mid_ci.DefaultCellStyle = DataGridViewCellStyle14
+        Me.kc_mid_ci.HeaderText = "Kc mid"
+        Me.kc_mid_ci.MinimumWidth = 6
+        Me.kc_mid_ci.Name = "kc_mid_ci"
+        Me.kc_mid_ci.Width = 50
         '
-        'seed_dgv
+        'kc_end_ci
         '
         DataGridViewCellStyle15.BackColor = System.Drawing.Color.White
         DataGridViewCellStyle15.Format = "N2"
         DataGridViewCellStyle15.NullValue = Nothing
-        Me.seed_dgv.DefaultCellStyle = DataGridViewCellStyle15
-        Me.seed_dgv.HeaderText = "Kc end"
-        Me.seed_dgv.MinimumWidth = 6
-        Me.seed_dgv.Name = "seed_dgv"
-        Me.seed_dgv.Width = 50
+        Me.kc_end_ci.DefaultCellStyle = DataGridViewCellStyle15
+        Me.kc_end_ci.HeaderText = "Kc end"
+        Me.kc_end_ci.MinimumWidth = 6
+        Me.kc_end_ci.Name = "kc_end_ci"
+        Me.kc_end_ci.Width = 50
         '
         'Column14
         '
@@ -1152,7 +1152,7 @@ Partial Class crop_data
         Me.TabPage3.Controls.Add(Me.Eff_pump_nad)
         Me.TabPage3.Controls.Add(Me.motor_clb)
         Me.TabPage3.Controls.Add(Me.desal_clb)
-        Me.TabPage3.Controls.Add(Me.depth_nad)
+        Me.TabPage3.Controls.Add(Me.pump_depth_label)
         Me.TabPage3.Controls.Add(Me.pump_depth_nad)
         Me.TabPage3.Controls.Add(Me.Button8)
         Me.TabPage3.Controls.Add(Me.result_dgv)
@@ -1317,15 +1317,15 @@ Partial Class crop_data
         Me.desal_clb.Size = New System.Drawing.Size(172, 55)
         Me.desal_clb.TabIndex = 63
         '
-        'depth_nad
+        'pump_depth_label
         '
-        Me.depth_nad.AutoSize = True
-        Me.depth_nad.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.depth_nad.Location = New System.Drawing.Point(633, 238)
-        Me.depth_nad.Name = "depth_nad"
-        Me.depth_nad.Size = New System.Drawing.Size(120, 16)
-        Me.depth_nad.TabIndex = 62
-        Me.depth_nad.Text = "Pumping depth (m)"
+        Me.pump_depth_label.AutoSize = True
+        Me.pump_depth_label.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.pump_depth_label.Location = New System.Drawing.Point(633, 238)
+        Me.pump_depth_label.Name = "pump_depth_label"
+        Me.pump_depth_label.Size = New System.Drawing.Size(120, 16)
+        Me.pump_depth_label.TabIndex = 62
+        Me.pump_depth_label.Text = "Pumping depth (m)"
         '
         'pump_depth_nad
         '
@@ -1351,7 +1351,7 @@ Partial Class crop_data
         Me.result_dgv.AllowUserToResizeColumns = False
         Me.result_dgv.BackgroundColor = System.Drawing.SystemColors.ControlLightLight
         Me.result_dgv.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.result_dgv.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Cropx, Me.Column8, Me.Fertilizer0, Me.Column11, Me.Column10, Me.Rate_fertilizer0, Me.Column12, Me.Fertilizer1, Me.Rate_fertilizer1, Me.DataGridViewTextBoxColumn13, Me.Column7, Me.Column9})
+        Me.result_dgv.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Cropx, Me.Column8, Me.irrig_applied_res, Me.Column11, Me.Column10, Me.yield_res, Me.Column12, Me.profit_res, Me.ec_soil_res, Me.DataGridViewTextBoxColumn13, Me.Column7, Me.Column9})
         DataGridViewCellStyle23.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle23.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle23.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1390,14 +1390,14 @@ Partial Class crop_data
         Me.Column8.Name = "Column8"
         Me.Column8.Width = 70
         '
-        'Fertilizer0
+        'irrig_applied_res
         '
         DataGridViewCellStyle26.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Fertilizer0.DefaultCellStyle = DataGridViewCellStyle26
-        Me.Fertilizer0.HeaderText = "Irrigation applied (m3/ha)"
-        Me.Fertilizer0.MinimumWidth = 6
-        Me.Fertilizer0.Name = "Fertilizer0"
-        Me.Fertilizer0.Width = 70
+        Me.irrig_applied_res.DefaultCellStyle = DataGridViewCellStyle26
+        Me.irrig_applied_res.HeaderText = "Irrigation applied (m3/ha)"
+        Me.irrig_applied_res.MinimumWidth = 6
+        Me.irrig_applied_res.Name = "irrig_applied_res"
+        Me.irrig_applied_res.Width = 70
         '
         'Column11
         '
@@ -1418,14 +1418,14 @@ Partial Class crop_data
         Me.Column10.Name = "Column10"
         Me.Column10.Width = 70
         '
-        'Rate_fertilizer0
+        'yield_res
         '
         DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Rate_fertilizer0.DefaultCellStyle = DataGridViewCellStyle3
-        Me.Rate_fertilizer0.HeaderText = "Yield (kg/ha)"
-        Me.Rate_fertilizer0.MinimumWidth = 6
-        Me.Rate_fertilizer0.Name = "Rate_fertilizer0"
-        Me.Rate_fertilizer0.Width = 70
+        Me.yield_res.DefaultCellStyle = DataGridViewCellStyle3
+        Me.yield_res.HeaderText = "Yield (kg/ha)"
+        Me.yield_res.MinimumWidth = 6
+        Me.yield_res.Name = "yield_res"
+        Me.yield_res.Width = 70
         '
         'Column12
         '
@@ -1437,25 +1437,25 @@ Partial Class crop_data
         Me.Column12.Name = "Column12"
         Me.Column12.Width = 50
         '
-        'Fertilizer1
+        'profit_res
         '
         DataGridViewCellStyle6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Fertilizer1.DefaultCellStyle = DataGridViewCellStyle6
-        Me.Fertilizer1.HeaderText = "Marginal profit ($/ha)"
-        Me.Fertilizer1.MinimumWidth = 6
-        Me.Fertilizer1.Name = "Fertilizer1"
-        Me.Fertilizer1.Width = 70
+        Me.profit_res.DefaultCellStyle = DataGridViewCellStyle6
+        Me.profit_res.HeaderText = "Marginal profit ($/ha)"
+        Me.profit_res.MinimumWidth = 6
+        Me.profit_res.Name = "profit_res"
+        Me.profit_res.Width = 70
         '
-        'Rate_fertilizer1
+        'ec_soil_res
         '
         DataGridViewCellStyle7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         DataGridViewCellStyle7.Format = "N2"
         DataGridViewCellStyle7.NullValue = Nothing
-        Me.Rate_fertilizer1.DefaultCellStyle = DataGridViewCellStyle7
-        Me.Rate_fertilizer1.HeaderText = "EC sat. extract (dS/m)"
-        Me.Rate_fertilizer1.MinimumWidth = 6
-        Me.Rate_fertilizer1.Name = "Rate_fertilizer1"
-        Me.Rate_fertilizer1.Width = 60
+        Me.ec_soil_res.DefaultCellStyle = DataGridViewCellStyle7
+        Me.ec_soil_res.HeaderText = "EC sat. extract (dS/m)"
+        Me.ec_soil_res.MinimumWidth = 6
+        Me.ec_soil_res.Name = "ec_soil_res"
+        Me.ec_soil_res.Width = 60
         '
         'DataGridViewTextBoxColumn13
         '

@@ -22,7 +22,7 @@ Partial Public Class crop_data
                 Exit For
             End If
         Next
-        Dim non_template_rainfall As Single
+        Dim rainfall_factor As Single
         ' Both files below are written with bare names, so they land in the current directory.
         ' CurDir() later points at the same folder.
         ofile = "input.dat"
@@ -59,8 +59,8 @@ Partial Public Class crop_data
             w.WriteLine(Str(CDbl(inc_temp_nad.Value.ToString))) 'Climate change temperature delta
             ' A percentage change becomes a multiplier. For example, 10 gives 1.1, -20 gives 0.8
             ' and 0 gives 1.
-            non_template_rainfall = (1 + (inc_rain_nad.Value / 100)) 'Climate change rainfall delta
-            w.WriteLine(Str(non_template_rainfall))
+            rainfall_factor = (1 + (inc_rain_nad.Value / 100)) 'Climate change rainfall delta
+            w.WriteLine(Str(rainfall_factor))
 
         End Using 'No folder is indicated... w is closed automatically
 
@@ -112,7 +112,7 @@ Partial Public Class crop_data
 
     Private Sub Button7_Click(sender As Object, e As EventArgs)
         Dim r1, r2, r3, r4 As Integer 'local crop parameters
-        Dim kyield As Single
+        Dim total_days As Single
         Dim i As Integer
         Dim encontre As Boolean
         Dim co As String
@@ -135,8 +135,8 @@ Partial Public Class crop_data
             r2 = cycle_dgv(6, i - 1).Value.ToString
             r3 = cycle_dgv(7, i - 1).Value.ToString
             r4 = cycle_dgv(8, i - 1).Value.ToString
-            ' kyield is the season length. For example, 30+45+45+30 gives 150 days.
-            kyield = r1 + r2 + r3 + r4
+            ' total_days is the season length. For example, 30+45+45+30 gives 150 days.
+            total_days = r1 + r2 + r3 + r4
             mes = cycle_dgv(3, i - 1).Value.ToString
             ' doy counts the days before the sowing month. For month 3, with 31 and 28 in ndm(1)
             ' and ndm(2), it is 59. For month 1 it is 0.
@@ -149,7 +149,7 @@ Partial Public Class crop_data
             ' ncr is the 1-based slot shared by the per-crop arrays below and the order of rows in
             ' Crop_info.
             ncr = ncr + 1
-            Crop_info.Rows.Add(ComboBox1.SelectedItem, doy, r1, r2, r3, r4, kyield, kc_mid(n_selected), kc_end(n_selected), gc_ref(n_selected), se)
+            Crop_info.Rows.Add(ComboBox1.SelectedItem, doy, r1, r2, r3, r4, total_days, kc_mid(n_selected), kc_end(n_selected), gc_ref(n_selected), se)
         Else
             ncr = ncr + 1
             Crop_info.Rows.Add(ComboBox1.SelectedItem, co, co, co, co, co, co, co, co, co, se)
@@ -302,8 +302,8 @@ Partial Public Class crop_data
     Private Sub combobox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim i, p As Integer
 
-        Dim start1, start2, dur0, dur1, dur2, dur3, kyield As String
-        Dim kyield_cycle As Single
+        Dim start1, start2, dur0, dur1, dur2, dur3, total_days As String
+        Dim total_days_cycle As Single
 
         ListBox3.Items.Clear()
 
@@ -325,7 +325,7 @@ Partial Public Class crop_data
         dur1 = "45"
         dur2 = "45"
         dur3 = "30"
-        kyield = "150"
+        total_days = "150"
 
 
         Dim s1, s2 As Integer
@@ -346,8 +346,8 @@ Partial Public Class crop_data
             For p = 1 To n_crop_b
                 ' Base cycles are linked to the crop by latin name, not by display name.
                 If latin_name_b(p) = latin_name(i) Then
-                    ' calculating Kyield in the crop production cycles. table
-                    kyield_cycle = dur_a(p) + dur_b(p) + dur_c(p) + dur_d(p)
+                    ' calculating the total days of the crop production cycle
+                    total_days_cycle = dur_a(p) + dur_b(p) + dur_c(p) + dur_d(p)
                     ' When checked, sowing months are shifted by six and wrapped back into the
                     ' range 1 to 12. For example, 9 becomes 3 and 4 becomes 10.
                     If CheckBox1.Checked = True Then
@@ -359,12 +359,12 @@ Partial Public Class crop_data
                         s1 = start_1(p)
                         s2 = start_2(p)
                     End If
-                    cycle_dgv.Rows.Add(name_crop_b(p), climate(p), obs(p), Str(s1), Str(s2), Str(dur_a(p)), Str(dur_b(p)), Str(dur_c(p)), Str(dur_d(p)), Str(kyield_cycle))
+                    cycle_dgv.Rows.Add(name_crop_b(p), climate(p), obs(p), Str(s1), Str(s2), Str(dur_a(p)), Str(dur_b(p)), Str(dur_c(p)), Str(dur_d(p)), Str(total_days_cycle))
                     npob = npob + 1
 
                 End If
             Next
-            If cycle_dgv.RowCount = 0 Then cycle_dgv.Rows.Add("", "", "", start1, start2, dur0, dur1, dur2, dur3, kyield)
+            If cycle_dgv.RowCount = 0 Then cycle_dgv.Rows.Add("", "", "", start1, start2, dur0, dur1, dur2, dur3, total_days)
 
         End If
     End Sub

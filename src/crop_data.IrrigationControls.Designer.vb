@@ -15,7 +15,7 @@ Partial Class crop_data
     Friend WithEvents Eff_pump_nad As System.Windows.Forms.NumericUpDown
     Friend WithEvents motor_clb As System.Windows.Forms.CheckedListBox
     Friend WithEvents desal_clb As System.Windows.Forms.CheckedListBox
-    Friend WithEvents depth_nad As System.Windows.Forms.Label
+    Friend WithEvents pump_depth_label As System.Windows.Forms.Label
     Friend WithEvents pump_depth_nad As System.Windows.Forms.NumericUpDown
     Friend WithEvents Button8 As System.Windows.Forms.Button
     Friend WithEvents result_dgv As System.Windows.Forms.DataGridView
@@ -51,13 +51,13 @@ Partial Class crop_data
     Friend WithEvents ToolStripMenuItem17 As ToolStripMenuItem
     Friend WithEvents Cropx As DataGridViewTextBoxColumn
     Friend WithEvents Column8 As DataGridViewTextBoxColumn
-    Friend WithEvents Fertilizer0 As DataGridViewTextBoxColumn
+    Friend WithEvents irrig_applied_res As DataGridViewTextBoxColumn
     Friend WithEvents Column11 As DataGridViewTextBoxColumn
     Friend WithEvents Column10 As DataGridViewTextBoxColumn
-    Friend WithEvents Rate_fertilizer0 As DataGridViewTextBoxColumn
+    Friend WithEvents yield_res As DataGridViewTextBoxColumn
     Friend WithEvents Column12 As DataGridViewTextBoxColumn
-    Friend WithEvents Fertilizer1 As DataGridViewTextBoxColumn
-    Friend WithEvents Rate_fertilizer1 As DataGridViewTextBoxColumn
+    Friend WithEvents profit_res As DataGridViewTextBoxColumn
+    Friend WithEvents ec_soil_res As DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn13 As DataGridViewTextBoxColumn
     Friend WithEvents Column7 As DataGridViewTextBoxColumn
 End Class

@@ -3,7 +3,7 @@ Imports System.Math
 Partial Public Class crop_data
     Inherits System.Windows.Forms.Form
 
-    Private Sub control_fa_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub crop_data_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If Not System.IO.Directory.Exists(CurDir() + "\weather") Then
             System.IO.Directory.CreateDirectory(CurDir() + "\weather")
@@ -263,7 +263,7 @@ Partial Public Class crop_data
         Label4.Text = vs(154)
         Label10.Text = vs(155)
         Label8.Text = vs(156)
-        depth_nad.Text = vs(157)
+        pump_depth_label.Text = vs(157)
         Label9.Text = vs(158)
         Label6.Text = vs(159)
 
@@ -365,7 +365,7 @@ Partial Public Class crop_data
 
         Dim net_benef As Single
         Dim ecs_n As Single, ecs_best_n As Single
-        Dim lr_n As Single
+        Dim yield_n As Single
         Dim wr_min As Single, wr_max As Single, wr_step As Single, wr_best_n As Single
         Dim ad_max As Single, ad_wr As Single, uc_wr As Single, UC_INTERVAL As Single
         Dim WRn As Single, UCn As Single
@@ -450,25 +450,25 @@ Partial Public Class crop_data
                         ' Above the threshold eceu_coef, yield falls linearly with slope k_s. The
                         ' water-stress factor ky * (1 - ETa/ETm) applies in both branches.
                         If ecs_n > eceu_coef(i) Then
-                            lr_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                            yield_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
 
                         Else
 
-                            lr_n = yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                            yield_n = yb(i) * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
                         End If
 
                         ' Keeps band yield within 0..yb, so a steep salinity slope cannot give a
                         ' negative yield.
-                        If lr_n < 0 Then
-                            lr_n = 0
+                        If yield_n < 0 Then
+                            yield_n = 0
                         End If
 
-                        If lr_n > yb(i) Then
-                            lr_n = yb(i)
+                        If yield_n > yb(i) Then
+                            yield_n = yb(i)
                         End If
 
 
-                        sumap = sumap + lr_n / 10
+                        sumap = sumap + yield_n / 10
                         suma = suma + ecs_n / 10
 
                     Next
@@ -531,7 +531,7 @@ Partial Public Class crop_data
 
         Dim net_benef As Single
         Dim ecs_n As Single, ecs_best_n As Single
-        Dim lr_n As Single
+        Dim yield_n As Single
         Dim wr_min As Single, wr_max As Single, wr_step As Single, wr_best_n As Single
         Dim ad_max As Single, ad_wr As Single, uc_wr As Single, UC_INTERVAL As Single
         Dim WRn As Single, UCn As Single
@@ -619,23 +619,23 @@ Partial Public Class crop_data
 
                                 End If
                                 If ecs_n > eceu_coef(i) Then
-                                    lr_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                                    yield_n = (1 - k_s * (ecs_n - eceu_coef(i))) * yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
 
                                 Else
 
-                                    lr_n = yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
+                                    yield_n = yield_n_adj * (1 - (ky * (1 - et_a / analyze_weather_mean.et_season(i, 0))))
                                 End If
 
-                                If lr_n < 0 Then
-                                    lr_n = 0
+                                If yield_n < 0 Then
+                                    yield_n = 0
                                 End If
 
-                                If lr_n > yield_n_adj Then
-                                    lr_n = yb(i)
+                                If yield_n > yield_n_adj Then
+                                    yield_n = yb(i)
                                 End If
 
 
-                                sumap = sumap + lr_n / 10
+                                sumap = sumap + yield_n / 10
                                 suma = suma + ecs_n / 10
 
                             Next

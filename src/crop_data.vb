@@ -93,14 +93,14 @@ Partial Public Class crop_data
     Friend WithEvents DataGridViewTextBoxColumn8 As DataGridViewTextBoxColumn
     Friend WithEvents cycle_dgv_cb As DataGridViewCheckBoxColumn
     Friend WithEvents Crop_in_rot As DataGridViewTextBoxColumn
-    Friend WithEvents Yield_ci As DataGridViewTextBoxColumn
-    Friend WithEvents GE_ci As DataGridViewTextBoxColumn
-    Friend WithEvents prot_ci As DataGridViewTextBoxColumn
-    Friend WithEvents fat_ci As DataGridViewTextBoxColumn
-    Friend WithEvents ash_ci As DataGridViewTextBoxColumn
+    Friend WithEvents start_doy_ci As DataGridViewTextBoxColumn
+    Friend WithEvents phase_a_ci As DataGridViewTextBoxColumn
+    Friend WithEvents phase_b_ci As DataGridViewTextBoxColumn
+    Friend WithEvents phase_c_ci As DataGridViewTextBoxColumn
+    Friend WithEvents phase_d_ci As DataGridViewTextBoxColumn
     Friend WithEvents Column1 As DataGridViewTextBoxColumn
-    Friend WithEvents fres_ci As DataGridViewTextBoxColumn
-    Friend WithEvents seed_dgv As DataGridViewTextBoxColumn
+    Friend WithEvents kc_mid_ci As DataGridViewTextBoxColumn
+    Friend WithEvents kc_end_ci As DataGridViewTextBoxColumn
     Friend WithEvents Column14 As DataGridViewTextBoxColumn
     Friend WithEvents Column4 As DataGridViewTextBoxColumn
     Friend WithEvents date_format_us_cb As CheckBox
