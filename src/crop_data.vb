@@ -18,9 +18,6 @@ Partial Public Class crop_data
     Public number_years As Integer
     Public i_year As Integer
     Public weather_file As String
-    ''' <summary>
-    ''' Stays False until code assigns it.
-    ''' </summary>
     Public soil_analysis As Boolean
     Public n_type_soil As Integer
     Public strategy As Integer
@@ -28,53 +25,26 @@ Partial Public Class crop_data
     Public n_crops As Integer
     Public ncr As Integer
     Public i_m As Integer
-    ''' <summary>
-    ''' The names with parentheses are Single arrays, while ue_soil and wp are scalar Singles.
-    ''' </summary>
     Public ue_soil As Single
     Public wp As Single
-    ''' <summary>
-    ''' ky, et_a and wp_econ are scalar Singles, and the rest are Single arrays.
-    ''' </summary>
     Public ky As Single
     Public et_a As Single
     Public wp_econ As Single
-    ''' <summary>
-    ''' The four _w names all take the Integer of the first As clause, and start_doy is an Integer
-    ''' array.
-    ''' </summary>
     Public doy_i_w As Integer
     Public doy_f_w As Integer
     Public year_i_w As Integer
     Public year_f_w As Integer
-    ''' <summary>
-    ''' suma2 and sumap2 are scalar Singles, and the other names are one-dimensional Single arrays.
-    ''' </summary>
     Public suma2 As Single
     Public sumap2 As Single
-    ''' <summary>
-    ''' suma takes the Single of sumap's clause. lr_0 and water_required_0 are Single arrays, while
-    ''' suma_0 and sumap_0 in the same clause are scalar Singles, because only the parentheses make
-    ''' a name an array.
-    ''' </summary>
     Public suma As Single
     Public sumap As Single
     Public suma_0 As Single
     Public sumap_0 As Single
-    ''' <summary>
-    ''' All six names are Strings, and each starts as Nothing rather than as an empty string.
-    ''' </summary>
     Public selected_station, ofile, outfile_climagen, infile_climagen, mon_file, outfile2 As String
     Public n_ss As Integer
     Public yx As Single
     Public folder_name As String
-    ''' <summary>
-    ''' All fourteen names are scalar Singles and start at zero.
-    ''' </summary>
     Public e_ind_fix, h_op, tmax, tmin, emedio, decr, rext, dayl, solrad, vpd, xs0d, et0pm, delt, E_ind_var_irrig As Single
-    ''' <summary>
-    ''' All four names take the Single of the trailing As clause.
-    ''' </summary>
     Public cw, h_lift, eff_pump, eff_motor As Single
 
     'Required by the Windows Form Designer

@@ -57,7 +57,7 @@ Module Driver
         Return texts
     End Function
 
-    ''' <summary>Job 7: generates daily weather for a station, with OK pressed at once.</summary>
+    ''' <summary>Generates daily weather for a station, with OK pressed at once.</summary>
     Function GenerateWeather(f As crop_data, country As String, station As String, years As Integer) As String
         ShowTab(f, 1)
         f.ComboBox2.SelectedItem = country
@@ -67,7 +67,7 @@ Module Driver
         Return station & "_gen.csv"
     End Function
 
-    ''' <summary>Jobs 2, 3 and 5: picks a crop, adds its base cycle row to the pattern and proceeds.</summary>
+    ''' <summary>Picks a crop, adds its base cycle row to the pattern and proceeds.</summary>
     Sub Pattern(f As crop_data, crop As String, Optional cycleRow As Integer = 0)
         ShowTab(f, 0)
         f.ComboBox1.SelectedItem = crop
@@ -75,14 +75,14 @@ Module Driver
         f.Button2.PerformClick()
     End Sub
 
-    ''' <summary>Jobs 8 and 10: picks the weather file and calculates ET.</summary>
+    ''' <summary>Picks the weather file and calculates ET.</summary>
     Sub CalculateET(f As crop_data, weatherFile As String)
         ShowTab(f, 2)
         f.ListBox7.SelectedItem = weatherFile
         f.Button20.PerformClick()
     End Sub
 
-    ''' <summary>Jobs 2 to 10 for one crop on years of weather generated for a station.</summary>
+    ''' <summary>Pattern and ET for one crop on years of weather generated for a station.</summary>
     Function CropAtStation(crop As String, country As String, station As String, years As Integer) As crop_data
         Dim f As crop_data = Open()
         Dim weather As String = GenerateWeather(f, country, station, years)
@@ -91,7 +91,7 @@ Module Driver
         Return f
     End Function
 
-    ''' <summary>Jobs 2 to 10 for maize on three years of weather for Sevilla.</summary>
+    ''' <summary>Pattern and ET for maize on three years of weather for Sevilla.</summary>
     Function MaizeAtSevilla() As crop_data
         Return CropAtStation("Maize", "Spain", "Sevilla", 3)
     End Function

@@ -1,6 +1,6 @@
 Imports Crop_ET
 
-''' <summary>One test a job of the main window, driven as a user drives it.</summary>
+''' <summary>One test for each task of the main window, driven as a user drives it.</summary>
 Public Class JobTests
 
     <Fact>

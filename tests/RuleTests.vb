@@ -1,6 +1,6 @@
 Imports Crop_ET
 
-''' <summary>The rules and branches that the jobs rest on.</summary>
+''' <summary>The rules and branches that the window's tasks rest on.</summary>
 Public Class RuleTests
 
     <Fact>
